@@ -1,0 +1,351 @@
+Imports System.IO
+Imports System.Drawing.Imaging
+''' <summary>
+''' Lists one UserControl1 row per skin button across all skin forms, each row holding four key
+''' slots.
+''' </summary>
+Public Class Form_keyconfig
+    Private PanelScrollLocation As Point
+    Private CheckedListBox_skin_SelectIndex As Integer
+    Private CheckedListBox_skin_SelectPath As String
+
+    Public Button_keyconfig1_TextChanged_Ignore As Integer
+    Public keyconfig_panel() As UserControl1
+
+    ''' <summary>
+    ''' Restores the scroll position saved on Deactivate; (0,0) means nothing was saved or the panel
+    ''' sat at the top.
+    ''' </summary>
+    Private Sub Form1_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+
+        '画面が貼り付いている場合、ここで最後にスクロールした位置だけ一瞬移動する。
+        If PanelScrollLocation.X = 0 AndAlso PanelScrollLocation.Y = 0 Then
+            Exit Sub
+        End If
+
+        ' AutoScrollPosition reads back negative but is set with positive offsets, so the saved
+        ' values are negated.
+        Panel1.AutoScrollPosition = New Point(-PanelScrollLocation.X, -PanelScrollLocation.Y)
+    End Sub
+
+    Private Sub Form1_Deactivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Deactivate
+        PanelScrollLocation = Panel1.AutoScrollPosition
+    End Sub
+
+    ''' <summary>
+    ''' Writes the rows into Form_config.TempSaveClassList at the selected skin's index. Nothing is
+    ''' written to disk here.
+    ''' </summary>
+    Private Sub Button_SaveClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_SaveClose.Click
+        Dim row As Integer
+        Dim colmun As Integer
+
+        If Form_config.TempSaveClassList(CheckedListBox_skin_SelectIndex) Is Nothing Then
+            Form_config.TempSaveClassList(CheckedListBox_skin_SelectIndex) = New Form_configSave_Class
+        End If
+        Form_config.TempSaveClassList(CheckedListBox_skin_SelectIndex).Path = CheckedListBox_skin_SelectPath
+
+        ' The per-form arrays are built only when the entry has none: one per skin_INI entry,
+        ' sized by that form's ButtonName count, with four key slots.
+        If Form_config.TempSaveClassList(CheckedListBox_skin_SelectIndex).Form Is Nothing Then
+            For row = 0 To skin_INI.Length - 1
+                ReDim Preserve Form_config.TempSaveClassList(CheckedListBox_skin_SelectIndex).Form(row)
+                Form_config.TempSaveClassList(CheckedListBox_skin_SelectIndex).Form(row) = New Form_configSave_Class.Button_Class
+                ReDim Form_config.TempSaveClassList(CheckedListBox_skin_SelectIndex).Form(row).Button_assign_SaveBefore(Skin_Form(row).ButtonName.Length - 1, 3)
+            Next row
+        End If
+
+        ' ButtonCount is refreshed on every OK, even when the arrays already existed.
+        For row = 0 To Skin_Form.Length - 1
+            Form_config.TempSaveClassList(CheckedListBox_skin_SelectIndex).Form(row).ButtonCount = Skin_Form(row).ButtonPictureBox.Length
+        Next row
+
+        Dim l As Integer
+
+        ' Each row carries its own form and button index, so its four keys go back to the slot
+        ' they were loaded from.
+        For row = 0 To keyconfig_panel.Length - 1
+            colmun = keyconfig_panel(row).KeyFormIndex
+            l = keyconfig_panel(row).KeyButtonIndex
+            Form_config.TempSaveClassList(CheckedListBox_skin_SelectIndex).Form(colmun).Button_assign_SaveBefore(l, 0) = keyconfig_panel(row).KeyRawAssign(0)
+            Form_config.TempSaveClassList(CheckedListBox_skin_SelectIndex).Form(colmun).Button_assign_SaveBefore(l, 1) = keyconfig_panel(row).KeyRawAssign(1)
+            Form_config.TempSaveClassList(CheckedListBox_skin_SelectIndex).Form(colmun).Button_assign_SaveBefore(l, 2) = keyconfig_panel(row).KeyRawAssign(2)
+            Form_config.TempSaveClassList(CheckedListBox_skin_SelectIndex).Form(colmun).Button_assign_SaveBefore(l, 3) = keyconfig_panel(row).KeyRawAssign(3)
+        Next row
+
+        Me.Close()
+    End Sub
+
+    Private Sub Button_Cancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Cancel.Click
+        Me.Close()
+    End Sub
+
+    ''' <summary>
+    ''' Send_StartOrDefault 0 is the first load: it creates the rows and prefers saved keys. 1 is a
+    ''' reset: it reuses the rows and reads skin defaults only.
+    ''' </summary>
+    Private Sub keyconfig_panel_Load(ByVal Send_StartOrDefault As Integer)
+        Dim Tempint As Integer
+        Dim TempFontSizeInt As Single
+        Dim TempString As String
+
+        Dim misreadArray As Integer 'SaveSkinを読み込む場所、０スタート、-1でスキップ
+        Dim file_misreadArray As Integer '０スタート
+        Dim ButtonNumberArray() As Integer
+        Dim FormNumberArray() As Integer
+        Dim ButtonLabelArray() As String
+
+        Dim tempWidth As Integer
+
+        FormNumberArray = Nothing
+        ButtonNumberArray = Nothing
+        ButtonLabelArray = Nothing
+
+        ' Flattens forms and buttons into one list. Two forms with 3 and 2 buttons give 5 rows:
+        ' (0,0),(0,1),(0,2),(1,0),(1,1).
+        For mastertempint = 0 To Skin_Form.Length - 1
+            For masterbuttonint = 0 To Skin_Form(mastertempint).ButtonName.Length - 1
+                If Send_StartOrDefault = 0 Then
+                    ' Only the first load resizes keyconfig_panel; a reset keeps the existing
+                    ' rows.
+                    ReDim Preserve keyconfig_panel(file_misreadArray)
+                End If
+                ReDim Preserve FormNumberArray(file_misreadArray)
+                ReDim Preserve ButtonNumberArray(file_misreadArray)
+                ReDim Preserve ButtonLabelArray(file_misreadArray)
+                FormNumberArray(file_misreadArray) = mastertempint
+                ButtonNumberArray(file_misreadArray) = masterbuttonint
+                ButtonLabelArray(file_misreadArray) = Skin_Form(mastertempint).ButtonName(masterbuttonint)
+                file_misreadArray = file_misreadArray + 1
+            Next masterbuttonint
+        Next mastertempint
+
+        ' Leaves room for the vertical scroll bar plus a 20 px margin.
+        tempWidth = Panel1.ClientSize.Width - SystemInformation.VerticalScrollBarWidth - 20
+
+        'SaveSkin読み込み？スルー？
+        Dim izime7 As Integer = 0
+        Try
+            ' Saved entries are matched by skin path, ignoring case. On a match, GoTo leaves
+            ' misreadArray at that entry's index for the reads below.
+            For misreadArray = 0 To Form_config.TempSaveClassList.Length - 1
+                If Form_config.TempSaveClassList(misreadArray) Is Nothing Then
+                ElseIf LCase(CheckedListBox_skin_SelectPath) = LCase(Form_config.TempSaveClassList(misreadArray).Path) Then
+                    izime7 = 1
+                    GoTo TempSaveClassList_EXIT
+                End If
+            Next misreadArray
+        Catch ex As Exception
+        End Try
+
+TempSaveClassList_EXIT:
+
+        ' The row counter is reused, restarting at 0.
+        For file_misreadArray = 0 To keyconfig_panel.Length - 1
+            If Send_StartOrDefault = 0 Then
+                keyconfig_panel(file_misreadArray) = New UserControl1
+                keyconfig_panel(file_misreadArray).Name = "keyconfig_panel" + CStr(file_misreadArray)
+                keyconfig_panel(file_misreadArray).KeyFormIndex = FormNumberArray(file_misreadArray)
+                keyconfig_panel(file_misreadArray).KeyButtonIndex = ButtonNumberArray(file_misreadArray)
+                keyconfig_panel(file_misreadArray).Index = file_misreadArray
+            End If
+
+            If Send_StartOrDefault = 0 Then
+                If izime7 = 1 Then
+                    'エラーを無視
+                    Try
+                        ' Any failure reading the saved slot, such as a missing Form or a shorter
+                        ' array, falls back to the skin default for that slot.
+                        Tempint = Form_config.TempSaveClassList(misreadArray).Form(FormNumberArray(file_misreadArray)).Button_assign_SaveBefore(ButtonNumberArray(file_misreadArray), 0)
+                    Catch ex As Exception
+                        Tempint = Skin_Form(FormNumberArray(file_misreadArray)).Button_assign_default(ButtonNumberArray(file_misreadArray), 0)
+                    End Try
+                Else
+                    Tempint = Skin_Form(FormNumberArray(file_misreadArray)).Button_assign_default(ButtonNumberArray(file_misreadArray), 0)
+                End If
+            Else
+                Tempint = Skin_Form(FormNumberArray(file_misreadArray)).Button_assign_default(ButtonNumberArray(file_misreadArray), 0)
+            End If
+            TempString = KeyAssign_IntegerToString(Tempint)
+            TempString = KeyAssign_FontSize(TempString, TempFontSizeInt)
+            keyconfig_panel(file_misreadArray).Button_keyconfig1.Font = New Font(keyconfig_panel(file_misreadArray).Button_keyconfig1.Font.Name, TempFontSizeInt)
+            ' KeyRawAssign keeps the raw integer; OK writes back this value, not the button text.
+            keyconfig_panel(file_misreadArray).KeyRawAssign(0) = Tempint
+            keyconfig_panel(file_misreadArray).Button_keyconfig1.Text = TempString
+
+            If Send_StartOrDefault = 0 Then
+                If izime7 = 1 Then
+                    'エラーを無視
+                    Try
+                        Tempint = Form_config.TempSaveClassList(misreadArray).Form(FormNumberArray(file_misreadArray)).Button_assign_SaveBefore(ButtonNumberArray(file_misreadArray), 1)
+                    Catch ex As Exception
+                        Tempint = Skin_Form(FormNumberArray(file_misreadArray)).Button_assign_default(ButtonNumberArray(file_misreadArray), 1)
+                    End Try
+                Else
+                    Tempint = Skin_Form(FormNumberArray(file_misreadArray)).Button_assign_default(ButtonNumberArray(file_misreadArray), 1)
+                End If
+            Else
+                Tempint = Skin_Form(FormNumberArray(file_misreadArray)).Button_assign_default(ButtonNumberArray(file_misreadArray), 1)
+            End If
+            TempString = KeyAssign_IntegerToString(Tempint)
+            TempString = KeyAssign_FontSize(TempString, TempFontSizeInt)
+            keyconfig_panel(file_misreadArray).Button_keyconfig2.Font = New Font(keyconfig_panel(file_misreadArray).Button_keyconfig2.Font.Name, TempFontSizeInt)
+
+            keyconfig_panel(file_misreadArray).KeyRawAssign(1) = Tempint
+            keyconfig_panel(file_misreadArray).Button_keyconfig2.Text = KeyAssign_IntegerToString(Tempint)
+
+            If Send_StartOrDefault = 0 Then
+                If izime7 = 1 Then
+                    'エラーを無視
+                    Try
+                        Tempint = Form_config.TempSaveClassList(misreadArray).Form(FormNumberArray(file_misreadArray)).Button_assign_SaveBefore(ButtonNumberArray(file_misreadArray), 2)
+                    Catch ex As Exception
+                        Tempint = Skin_Form(FormNumberArray(file_misreadArray)).Button_assign_default(ButtonNumberArray(file_misreadArray), 2)
+                    End Try
+                Else
+                    Tempint = Skin_Form(FormNumberArray(file_misreadArray)).Button_assign_default(ButtonNumberArray(file_misreadArray), 2)
+                End If
+            Else
+                Tempint = Skin_Form(FormNumberArray(file_misreadArray)).Button_assign_default(ButtonNumberArray(file_misreadArray), 2)
+            End If
+            TempString = KeyAssign_IntegerToString(Tempint)
+            TempString = KeyAssign_FontSize(TempString, TempFontSizeInt)
+            keyconfig_panel(file_misreadArray).Button_keyconfig3.Font = New Font(keyconfig_panel(file_misreadArray).Button_keyconfig3.Font.Name, TempFontSizeInt)
+
+            keyconfig_panel(file_misreadArray).KeyRawAssign(2) = Tempint
+            keyconfig_panel(file_misreadArray).Button_keyconfig3.Text = KeyAssign_IntegerToString(Tempint)
+
+            If Send_StartOrDefault = 0 Then
+                If izime7 = 1 Then
+                    'エラーを無視
+                    Try
+                        Tempint = Form_config.TempSaveClassList(misreadArray).Form(FormNumberArray(file_misreadArray)).Button_assign_SaveBefore(ButtonNumberArray(file_misreadArray), 3)
+
+                    Catch ex As Exception
+                        Tempint = Skin_Form(FormNumberArray(file_misreadArray)).Button_assign_default(ButtonNumberArray(file_misreadArray), 3)
+                    End Try
+                Else
+                    Tempint = Skin_Form(FormNumberArray(file_misreadArray)).Button_assign_default(ButtonNumberArray(file_misreadArray), 3)
+                End If
+            Else
+                Tempint = Skin_Form(FormNumberArray(file_misreadArray)).Button_assign_default(ButtonNumberArray(file_misreadArray), 3)
+            End If
+            TempString = KeyAssign_IntegerToString(Tempint)
+            TempString = KeyAssign_FontSize(TempString, TempFontSizeInt)
+            keyconfig_panel(file_misreadArray).Button_keyconfig4.Font = New Font(keyconfig_panel(file_misreadArray).Button_keyconfig4.Font.Name, TempFontSizeInt)
+
+            keyconfig_panel(file_misreadArray).KeyRawAssign(3) = Tempint
+            keyconfig_panel(file_misreadArray).Button_keyconfig4.Text = KeyAssign_IntegerToString(Tempint)
+
+            If Send_StartOrDefault = 0 Then
+                ' Rows are stacked from (10,10) with a 10 px gap below the previous row's Bottom,
+                ' so they must be placed in order.
+                Panel1.Controls.Add(keyconfig_panel(file_misreadArray))
+
+                If file_misreadArray = 0 Then
+                    keyconfig_panel(file_misreadArray).Location = New System.Drawing.Point(10, 10)
+                Else
+                    keyconfig_panel(file_misreadArray).Location = New System.Drawing.Point(10, keyconfig_panel(file_misreadArray - 1).Bottom + 10)
+                End If
+                keyconfig_panel(file_misreadArray).Width = tempWidth
+            End If
+
+            keyconfig_panel(file_misreadArray).Label_keyname.Text = ButtonLabelArray(file_misreadArray)
+
+        Next file_misreadArray
+
+        ' Moving Panel_Dummy under the last row stretches the auto-scroll area to just past that
+        ' row.
+        Panel_Dummy.Top = keyconfig_panel(keyconfig_panel.Length - 1).Bottom
+
+    End Sub
+
+    Private Sub Form_keyconfig_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        ' The form is disposed on close, so each opening needs a new instance.
+        Me.Dispose()
+    End Sub
+
+    Private Sub Form_keyconfig_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ' Integer division places the dialog relative to Form_config. At (100,200) and 1000x500,
+        ' it opens at (300,150).
+        Me.Location = New Point(Form_config.Left + Form_config.Width \ 5, Form_config.Top - Form_config.Height \ 10)
+        CheckedListBox_skin_SelectIndex = Form_config.CheckedListBox_skin.SelectedIndex 'index
+        ' The path, not the index, is what matches saved entries in keyconfig_panel_Load.
+        CheckedListBox_skin_SelectPath = DictionaryEntryItem.HideItem(Form_config.CheckedListBox_skin.SelectedItem) 'path
+
+        ' Layout is suspended while many rows are added and positioned.
+        Me.SuspendLayout()
+        keyconfig_panel_Load(0)
+        Me.ResumeLayout()
+    End Sub
+
+    Private Sub Form_keyconfig_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+        ' Grows the form when the Cancel button ends at or below its height.
+        If Button_Cancel.Bottom >= Me.Height Then
+            Me.Height = Button_Cancel.Bottom + 10
+        End If
+    End Sub
+
+    Private Sub Button_Default_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Default.Click
+        Me.SuspendLayout()
+        ' Held at 1 only while texts are blanked; it is back to 0 before the defaults are written.
+        Button_keyconfig1_TextChanged_Ignore = 1
+        For index2 = keyconfig_panel.Length - 1 To 0 Step -1
+            ' A fresh zeroed array of slots 0 to 3 replaces each row's keys.
+            keyconfig_panel(index2).KeyRawAssign = New Integer(3) {}
+            keyconfig_panel(index2).Label_keyname.Text = vbNullString
+            keyconfig_panel(index2).Button_keyconfig1.Text = vbNullString
+            keyconfig_panel(index2).Button_keyconfig2.Text = vbNullString
+            keyconfig_panel(index2).Button_keyconfig3.Text = vbNullString
+            keyconfig_panel(index2).Button_keyconfig4.Text = vbNullString
+            keyconfig_panel(index2).Button_keyconfig1.BackColor = Color.FloralWhite
+            keyconfig_panel(index2).Button_keyconfig2.BackColor = SystemColors.ControlDark
+            keyconfig_panel(index2).Button_keyconfig3.BackColor = SystemColors.ControlDark
+            keyconfig_panel(index2).Button_keyconfig4.BackColor = SystemColors.ControlDark
+            keyconfig_panel(index2).Button_keyconfig2.Enabled = False
+            keyconfig_panel(index2).Button_keyconfig3.Enabled = False
+            keyconfig_panel(index2).Button_keyconfig4.Enabled = False
+        Next index2
+        Button_keyconfig1_TextChanged_Ignore = 0
+        ' Only the rows change here; TempSaveClassList keeps the old keys until OK is pressed.
+        keyconfig_panel_Load(1)
+        Me.ResumeLayout()
+    End Sub
+
+    ''' <summary>
+    ''' Drag-scrolls the panel vertically while the same mouse buttons stay held, polling with
+    ''' WaitTime(20).
+    ''' </summary>
+    Private Sub Panel1_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Panel1.MouseDown
+        Dim rr As Integer
+        Dim rr_mouse As Integer
+        Dim rr_next As Integer
+
+
+        Dim mouse_side = MouseButtons
+
+        rr_mouse = MousePosition.Y
+        ' Converts the negative AutoScrollPosition into the positive offset at the start of the
+        ' drag.
+        rr = 0 - Panel1.AutoScrollPosition.Y
+Continue_SystemInformatin:
+        If mouse_side = MouseButtons Then
+            Call WaitTime(20)
+            ' New offset = start offset + distance the pointer moved up. From 100, moving up 30 px
+            ' gives 130; moving down 150 px gives -50, clamped to 0.
+            rr_next = rr_mouse - MousePosition.Y + rr
+            If rr_next < 0 Then
+                rr_next = 0
+            End If
+            Panel1.AutoScrollPosition = New Point(0, rr_next)
+            GoTo Continue_SystemInformatin
+        End If
+
+        ' One last update after the buttons change, so the final pointer position is applied.
+        rr_next = rr_mouse - MousePosition.Y + rr
+        If rr_next < 0 Then
+            rr_next = 0
+        End If
+        Panel1.AutoScrollPosition = New Point(0, rr_next)
+    End Sub
+End Class
