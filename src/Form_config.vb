@@ -831,7 +831,7 @@ Public Class Form_config
                 ElseIf temp_Left = 0 AndAlso temp_Right = 0 Then
                     tempRectangle.Width = Skin_Form(i).sizechange_Size * Skin_Form(i).DefaultWidth
                     tempRectangle.X = temp_leftInt + Skin_Form(i).DefaultLeft + ((Skin_Form(i).DefaultWidth - tempRectangle.Width) \ 2)
-                ElseIf temp_Left = 0 AndAlso temp_Right = 0 Then
+                ElseIf temp_Left = 1 AndAlso temp_Right = 1 Then
                     tempRectangle.Width = Skin_Form(i).DefaultWidth
                     tempRectangle.X = temp_leftInt + Skin_Form(i).DefaultLeft
                 End If
@@ -844,7 +844,7 @@ Public Class Form_config
                 ElseIf temp_Top = 0 AndAlso temp_Bottom = 0 Then
                     tempRectangle.Height = Skin_Form(i).sizechange_Size * Skin_Form(i).DefaultHeight
                     tempRectangle.Y = temp_topInt + Skin_Form(i).DefaultTop + ((Skin_Form(i).DefaultHeight - tempRectangle.Height) \ 2)
-                ElseIf temp_Top = 0 AndAlso temp_Bottom = 0 Then
+                ElseIf temp_Top = 1 AndAlso temp_Bottom = 1 Then
                     tempRectangle.Height = Skin_Form(i).DefaultHeight
                     tempRectangle.Y = temp_topInt + Skin_Form(i).DefaultTop
                 End If
@@ -1011,7 +1011,7 @@ Public Class Form_config
                 ElseIf temp_Left = 0 AndAlso temp_Right = 0 Then
                     tempRectangle.Width = Skin_Form(i).sizechange_Size * Skin_Form(i).DefaultWidth
                     tempRectangle.X = temp_leftInt + Skin_Form(i).DefaultLeft + ((Skin_Form(i).DefaultWidth - tempRectangle.Width) \ 2)
-                ElseIf temp_Left = 0 AndAlso temp_Right = 0 Then
+                ElseIf temp_Left = 1 AndAlso temp_Right = 1 Then
                     tempRectangle.Width = Skin_Form(i).DefaultWidth
                     tempRectangle.X = temp_leftInt + Skin_Form(i).DefaultLeft
                 End If
@@ -1024,7 +1024,7 @@ Public Class Form_config
                 ElseIf temp_Top = 0 AndAlso temp_Bottom = 0 Then
                     tempRectangle.Height = Skin_Form(i).sizechange_Size * Skin_Form(i).DefaultHeight
                     tempRectangle.Y = temp_topInt + Skin_Form(i).DefaultTop + ((Skin_Form(i).DefaultHeight - tempRectangle.Height) \ 2)
-                ElseIf temp_Top = 0 AndAlso temp_Bottom = 0 Then
+                ElseIf temp_Top = 1 AndAlso temp_Bottom = 1 Then
                     tempRectangle.Height = Skin_Form(i).DefaultHeight
                     tempRectangle.Y = temp_topInt + Skin_Form(i).DefaultTop
                 End If
