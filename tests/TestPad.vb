@@ -72,10 +72,19 @@ Public Class TestPad
         End Using
     End Sub
 
+    ''' <summary>
+    ''' A skin's path relative to AppPathAdd, formed as the program's skin lists form it (on Mono
+    ''' the folder listing joins with "/").
+    ''' </summary>
+    Public Shared Function Listed(ByVal SkinName As String) As String
+        Dim folder As String = IO.Directory.GetDirectories(AppPathAdd & "skin").First(Function(d) d.EndsWith(SkinName))
+        Return Replace(folder & "\skin_main.ini", AppPathAdd, "")
+    End Function
+
     ''' <summary>Opens the settings as /config does, with the named skin as the one in use.</summary>
     Public Shared Function OpenConfig(ByVal SkinName As String) As Form_config
         Form_config_start = 1
-        main_INI.SKINPPATH = New String() {"skin\" & SkinName & "\skin_main.ini"}
+        main_INI.SKINPPATH = New String() {Listed(SkinName)}
         Dim config As Form_config = Global.VirtualPad.My.MyProject.Forms.Form_config
         config.Show()
         Return config
