@@ -133,7 +133,7 @@ Module Main_Module
 
             'ボタン数
             Dim ButtonCount As Integer = 0
-            Do While ButtonCount <= 999 AndAlso ini.Read("button" & Format(ButtonCount, "000") & "_image", Nothing) <> Nothing
+            Do While ini.Read("button" & Format(ButtonCount, "000") & "_image", Nothing) <> Nothing
                 ButtonCount += 1
             Loop
             ReDim f.ButtonName(ButtonCount - 1)
