@@ -35,19 +35,21 @@ Public Class SkinTests
     End Sub
 
     <Fact>
-    Public Sub SkinAnchoredLeftAndRightKeepsItsWidthWhenTheSizeSteps()
+    Public Sub SkinAnchoredOnBothSidesKeepsItsSizeWhenTheSizeStepsOrItMoves()
         TestPad.NewApp()
-        TestPad.MakeSkin("W", TestPad.Window(10, 10, 30, "left,right", "0,0=65,0,0,0"))
+        TestPad.MakeSkin("W", TestPad.Window(10, 10, 30, "left,right,top,bottom", "0,0=65,0,0,0"))
         Dim config As Form_config = TestPad.OpenConfig("W")
         Dim pad As Form1 = Skin_Form(0)
-        Dim width As Integer = pad.Width
+        Dim bounds As Rectangle = pad.Bounds
 
         TestPad.Send(config.TempMyPictureBox_SizeUp, TestPad.WM_LBUTTONDOWN)
-
-        Assert.Equal(width, pad.Width)
-        Assert.Equal(CInt(pad.DefaultHeight * 1.01), pad.Height)
+        Assert.Equal(bounds, pad.Bounds)
         Assert.Equal("101%", config.Label_Size.Text)
         Assert.Equal(CInt(40 * pad.BAIRITU_DefaultWidth * 1.01), pad.ButtonPictureBox(0).Width)
+
+        TestPad.Send(config.TempMyPictureBox_MoveDown, TestPad.WM_LBUTTONDOWN)
+        Assert.Equal(bounds.Size, pad.Size)
+        Assert.Equal(bounds.Top + CInt(Screen.GetBounds(pad).Height / 100), pad.Top)
     End Sub
 
     <Fact>
