@@ -67,7 +67,7 @@ Public Class Form1
 
 
     Private Function LOWORD(ByVal DWORD As Integer) As Short
-        Return DWORD And &HFFFF
+        Return (DWORD << 16) >> 16
     End Function
 
     Private Function HIWORD(ByVal DWORD As Integer) As Short
@@ -222,8 +222,11 @@ Public Class Form1
 
     Private Sub Form1_TouchUp(sender As Object, e As MouseEventArgs, ByVal ID As Integer) Handles Me.TouchUp
         ' This must mirror the increment in TouchDown, because TouchUpDate uses this count to
-        ' decide how many updates make up a batch.
+        ' decide how many updates make up a batch. A batch begun before the lift starts over, so
+        ' the lifted finger's buffered point is not hit-tested again.
         PushButton_ID_Count -= 1
+        Temp_Form1_TouchUpDate_PushButton_ID_Count = 0
+        PushButton_ID_TempXYList.Clear()
         Dim Temp_For_ButtonUp() As Form1
         Dim BackUp_For_ButtonUp() As Integer
         Dim Temp_ID As Integer
@@ -270,10 +273,10 @@ Public Class Form1
         ' fingers down, the first update is only stored, and the second update hit-tests both
         ' stored points together.
         If PushButton_ID_Count <= Temp_Form1_TouchUpDate_PushButton_ID_Count Then
-            ' Points are stored as "X-Y" text and split again on "-" below.
-            PushButton_ID_TempXYList.Add(e.X & "-" & e.Y)
+            ' Points are stored as "X,Y" text and split again on "," below.
+            PushButton_ID_TempXYList.Add(e.X & "," & e.Y)
         Else
-            PushButton_ID_TempXYList.Add(e.X & "-" & e.Y)
+            PushButton_ID_TempXYList.Add(e.X & "," & e.Y)
             Exit Sub
         End If
 
@@ -286,7 +289,7 @@ Public Class Form1
         For ia As Integer = 0 To ButtonDetection_Temp_i
             ButtonDetection_Temp_Rectangle_Value = ButtonDetectionPictureBox(ia).Bounds
             For iaa As Integer = 0 To PushButton_ID_TempXYList.Count - 1
-                Dim Split_Temp As String() = Split(PushButton_ID_TempXYList(iaa), "-")
+                Dim Split_Temp As String() = Split(PushButton_ID_TempXYList(iaa), ",")
                 Dim ButtonDetection_Temp_X As Integer = Split_Temp(0)
                 Dim ButtonDetection_Temp_Y As Integer = Split_Temp(1)
                 If ButtonDetection_Temp_Rectangle_Value.Contains(ButtonDetection_Temp_X, ButtonDetection_Temp_Y) Then

@@ -27,7 +27,7 @@ Public Class Form_config
         Const WM_POINTERDOWN As Integer = &H246 '0x0246
         Const WM_POINTERUP As Integer = &H247 '0x0247
         Private Function LOWORD(ByVal DWORD As Integer) As Short
-            Return CShort(DWORD And &HFFFF)
+            Return CShort((DWORD << 16) >> 16)
         End Function
 
         ''' <summary>
@@ -95,7 +95,7 @@ Public Class Form_config
         Const WM_POINTERDOWN As Integer = &H246 '0x0246
         Const WM_POINTERUP As Integer = &H247 '0x0247
         Private Function LOWORD(ByVal DWORD As Integer) As Short
-            Return CShort(DWORD And &HFFFF)
+            Return CShort((DWORD << 16) >> 16)
         End Function
 
         Private Function HIWORD(ByVal DWORD As Integer) As Short
@@ -147,7 +147,7 @@ Public Class Form_config
         Const WM_POINTERDOWN As Integer = &H246 '0x0246
         Const WM_POINTERUP As Integer = &H247 '0x0247
         Private Function LOWORD(ByVal DWORD As Integer) As Short
-            Return CShort(DWORD And &HFFFF)
+            Return CShort((DWORD << 16) >> 16)
         End Function
 
         Private Function HIWORD(ByVal DWORD As Integer) As Short
@@ -764,7 +764,7 @@ Public Class Form_config
             temp_Bottom = 0
             Dim tempanchor As String
             tempanchor = Nothing
-            For j = 0 To Skin_Form(i).sizechange_anchor.Length - 1
+            For j = 0 To If(Skin_Form(i).sizechange_anchor Is Nothing, -1, Skin_Form(i).sizechange_anchor.Length - 1)
                 tempanchor = Skin_Form(i).sizechange_anchor(j)
                 If tempanchor = "left" Then
                     temp_Left = 1
@@ -907,7 +907,7 @@ Public Class Form_config
             temp_Bottom = 0
             Dim tempanchor As String
             tempanchor = Nothing
-            For j = 0 To Skin_Form(i).sizechange_anchor.Length - 1
+            For j = 0 To If(Skin_Form(i).sizechange_anchor Is Nothing, -1, Skin_Form(i).sizechange_anchor.Length - 1)
                 tempanchor = Skin_Form(i).sizechange_anchor(j)
                 If tempanchor = "left" Then
                     temp_Left = 1

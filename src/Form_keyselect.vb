@@ -101,7 +101,7 @@ Public Class Form_keyselect
         End If
         Form_keyconfig.keyconfig_panel(Index).KeyRawAssign(KeysetControlIndex) = KeyAssign_StringToInteger(SelectedList)
         If Form_keyconfig.keyconfig_panel(Index).KeyRawAssign(KeysetControlIndex) = 0 Then
-            Form_keyconfig.keyconfig_panel(Index).Button_keyconfig1.Text = Nothing
+            Form_keyconfig.keyconfig_panel(Index).Controls.Find("Button_keyconfig" & (KeysetControlIndex + 1), True)(0).Text = Nothing
             Me.Close()
             Exit Sub
         End If

@@ -50,7 +50,7 @@ Public Class Form_start
 #End Region
 
     Private Function LOWORD(ByVal DWORD As Integer) As Short
-        Return CShort(DWORD And &HFFFF)
+        Return CShort((DWORD << 16) >> 16)
     End Function
 
     Private Function HIWORD(ByVal DWORD As Integer) As Short

@@ -56,6 +56,29 @@ Public Class InputTests
 
         TestPad.Touch(Pad, TestPad.WM_POINTERUP, X(1), 10)
         Assert.Equal(New String() {"mouse_event flags=4 dx=0 dy=0 data=0"}, TestPad.Sent())
+
+        ' Sliding on to a monitor left of the primary one (negative screen X) releases it too.
+        TestPad.Touch(Pad, TestPad.WM_POINTERDOWN, X(1), 10)
+        TestPad.Sent()
+        TestPad.Send(Pad, TestPad.WM_POINTERUPDATE, -20, Pad.Top + 10)
+        Assert.Equal(New String() {"mouse_event flags=4 dx=0 dy=0 data=0"}, TestPad.Sent())
+        Assert.False(Pad.ButtonPictureBox(1).Visible)
+    End Sub
+
+    <Fact>
+    Public Sub LiftingOneOfTwoFingersLeavesItsButtonReleased()
+        LoadPad("0,0=65,0,0,0", "50,0=66,0,0,0")
+        TestPad.Touch(Pad, TestPad.WM_POINTERDOWN, X(0), 10)
+        TestPad.Touch(Pad, TestPad.WM_POINTERDOWN, X(1), 10)
+        ' The second finger's update waits for the first finger's; the second finger lifts first.
+        TestPad.Touch(Pad, TestPad.WM_POINTERUPDATE, X(1), 10)
+        TestPad.Touch(Pad, TestPad.WM_POINTERUP, X(1), 10)
+        TestPad.Sent()
+
+        TestPad.Touch(Pad, TestPad.WM_POINTERUPDATE, X(0), 10)
+        Assert.Empty(TestPad.Sent())
+        Assert.False(Pad.ButtonPictureBox(1).Visible)
+        Assert.True(Pad.ButtonPictureBox(0).Visible)
     End Sub
 
     <Fact>

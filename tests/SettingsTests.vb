@@ -18,6 +18,8 @@ Public Class SettingsTests
         Assert.Equal(CheckState.Checked, list.GetItemCheckState(b))
 
         TestPad.Send(config.TempMyPictureBox_OpacityUp, TestPad.WM_LBUTTONDOWN)
+        ' A touch with the settings on a monitor left of the primary one (negative screen X).
+        TestPad.Send(config.TempMyPictureBox_OpacityUp, TestPad.WM_POINTERDOWN, -100, 10)
         list.SetItemChecked(a, True)
         list.SetItemChecked(b, False)
         list.SelectedIndex = a
@@ -25,7 +27,7 @@ Public Class SettingsTests
         config.Button_SaveClose.PerformClick()
 
         main_INI.FileLoad(AppPathAdd & "VirtualPad.ini")
-        Assert.Equal("55", main_INI.Read("opacity", Nothing))
+        Assert.Equal("60", main_INI.Read("opacity", Nothing))
         Assert.Equal("1", main_INI.Read("config_skinpreview", Nothing))
         Assert.Equal(Replace(paths(a), AppPathAdd, ""), main_INI.Read("skin", Nothing))
         Assert.Equal(Replace(paths(b), AppPathAdd, ""), main_INI.Read("listhide_skin00", Nothing))

@@ -74,6 +74,8 @@ Public Class SkinTests
         Dim row As Rectangle = menu.ListBox1.GetItemRectangle(Array.IndexOf(names, "B"))
         Dim x As Integer = menu.ListBox1.Left + row.X + 5
         Dim y As Integer = menu.ListBox1.Top + row.Y + 5
+        ' A drag across a monitor left of the primary one (negative screen X) changes nothing.
+        TestPad.Send(menu, TestPad.WM_POINTERUPDATE, -20, menu.Top + y)
         TestPad.Touch(menu, TestPad.WM_POINTERUPDATE, x, y)
         TestPad.Touch(menu, TestPad.WM_POINTERUP, x, y)
 
