@@ -174,7 +174,7 @@ Public Class Form1
         Dim Temp_ID_Count As Integer
         For i As Integer = 0 To ButtonDetectionPictureBox.Length - 1
             Dim Transparent_Flag As Integer = 0
-            Dim ButtonDetection_Temp_ColorValue As Color
+            Dim ButtonDetection_Temp_ColorValue As Color = Nothing
             Dim ButtonDetection_Temp_Rectangle_Value As Rectangle
             ButtonDetection_Temp_Rectangle_Value = ButtonDetectionPictureBox(i).Bounds
 
@@ -233,7 +233,7 @@ Public Class Form1
         Dim Temp_ID_Count As Integer = 0
         For i As Integer = 0 To ButtonDetectionPictureBox.Length - 1
             Dim Transparent_Flag As Integer = 0
-            Dim ButtonDetection_Temp_ColorValue As Color
+            Dim ButtonDetection_Temp_ColorValue As Color = Nothing
             Dim ButtonDetection_Temp_Rectangle_Value As Rectangle
             ButtonDetection_Temp_Rectangle_Value = ButtonDetectionPictureBox(i).Bounds
             If ButtonDetection_Temp_Rectangle_Value.Contains(e.Location) Then
@@ -293,7 +293,7 @@ Public Class Form1
                 Dim ButtonDetection_Temp_X As Integer = Split_Temp(0)
                 Dim ButtonDetection_Temp_Y As Integer = Split_Temp(1)
                 If ButtonDetection_Temp_Rectangle_Value.Contains(ButtonDetection_Temp_X, ButtonDetection_Temp_Y) Then
-                    Dim ButtonDetection_Temp_ColorValue As Color
+                    Dim ButtonDetection_Temp_ColorValue As Color = Nothing
                     Try
                         ButtonDetection_Temp_ColorValue = ButtonDetectionPictureBoxBitmap(ia).GetPixel((ButtonDetection_Temp_X - ButtonDetectionPictureBox(ia).Left) / BAIRITU_Width, (ButtonDetection_Temp_Y - ButtonDetectionPictureBox(ia).Top) / BAIRITU_Height)
                     Catch ex As Exception
@@ -429,7 +429,10 @@ Public Class Form1
                         Next
                         g.Dispose()
                         g = Nothing
+                        Dim OldBackGrand As Image = CType(Me.PictureBox1.Controls(ai), PictureBox).BackgroundImage
                         CType(Me.PictureBox1.Controls(ai), PictureBox).BackgroundImage = BackGrandPictureBoxTransparent
+                        ' The copy made on an earlier paint is freed; the button's own bitmap stays.
+                        If OldBackGrand IsNot Nothing AndAlso OldBackGrand IsNot Me.ButtonPictureBoxBitmap(Me.PictureBox1.Controls(ai).Tag) Then OldBackGrand.Dispose()
 
                     End If
                 End If

@@ -558,8 +558,8 @@ Public Class Form_config
     Private Sub Form_config_Shown(sender As Object, e As EventArgs) Handles Me.Shown
         ' If the laid-out window is too short for the buttons, for example after font scaling, it
         ' is grown so the cancel button shows with 10 px below it.
-        If Button_Cancel.Bottom >= Me.Height Then
-            Me.Height = Button_Cancel.Bottom + 10
+        If Button_Cancel.Bottom >= Me.ClientSize.Height Then
+            Me.ClientSize = New Size(Me.ClientSize.Width, Button_Cancel.Bottom + 10)
         End If
     End Sub
     ''' <summary>

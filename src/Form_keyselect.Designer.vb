@@ -105,7 +105,7 @@ Partial Class Form_keyselect
         Me.ListBox4.FormattingEnabled = True
         Me.ListBox4.IntegralHeight = False
         Me.ListBox4.ItemHeight = 34
-        Me.ListBox4.Items.AddRange(New Object() {"1", "2", "3", "4", "5", "6", "7", "8", "9", "0", "- (=)", "^ (~)", "\ (|)", "@ (`)", "[ ({)", "; (+)", ": (*)", "] ({)", ", (<)", ". (>)", "／ (?)", "＼ (_)"})
+        Me.ListBox4.Items.AddRange(New Object() {"1", "2", "3", "4", "5", "6", "7", "8", "9", "0", "- (=)", "^ (~)", "\ (|)", "@ (`)", "[ ({)", "; (+)", ": (*)", "] (})", ", (<)", ". (>)", "／ (?)", "＼ (_)"})
         Me.ListBox4.Location = New System.Drawing.Point(794, 12)
         Me.ListBox4.Name = "ListBox4"
         Me.ListBox4.Size = New System.Drawing.Size(255, 514)

@@ -74,10 +74,10 @@ Public Class Form_keyselect
     End Sub
 
     Private Sub Form_keyselect_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
-        ' Bottom is in client coordinates, while Height includes the border. The window grows by a
-        ' 10 px margin only when the buttons would be cut off.
-        If Button_Cancel.Bottom >= Me.Height Then
-            Me.Height = Button_Cancel.Bottom + 10
+        ' Bottom is in client coordinates, so it is compared with the client height. The window
+        ' grows by a 10 px margin only when the buttons would be cut off.
+        If Button_Cancel.Bottom >= Me.ClientSize.Height Then
+            Me.ClientSize = New Size(Me.ClientSize.Width, Button_Cancel.Bottom + 10)
         End If
     End Sub
 

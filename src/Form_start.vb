@@ -370,7 +370,7 @@ Public Class Form_start
             If Selected = 0 AndAlso ListBox1.Items.Count > 0 Then
                 ListBox1.SelectedItem = ListBox1.Items(0)
             End If
-            Me.ResumeLayout()
+            ListBox1.ResumeLayout()
             ListBox1.Visible = True
         ElseIf Timer1_Tick_Count >= 3 Then 'Picturebox open
             Me.SuspendLayout()
