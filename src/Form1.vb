@@ -82,7 +82,7 @@ Public Class Form1
 
         If m.Msg = WM_POINTERUPDATE Then
             'WM_POINTERUPDATE
-            Dim _Button As MouseButtons = 2 ^ 20
+            Dim _Button As MouseButtons = MouseButtons.Left
             Dim _Clicks As Integer = 1
             ' Pointer messages carry screen coordinates in lParam, x in the low word and y in the
             ' high word. Subtracting Left and Top gives form-relative points, which match client
@@ -90,17 +90,17 @@ Public Class Form1
             ' and Top 10 gives (60, 190).
             Dim _X As Integer = LOWORD(m.LParam.ToInt32) - Me.Left
             Dim _Y As Integer = HIWORD(m.LParam.ToInt32) - Me.Top
-            Up = New MouseEventArgs(_Button, _Clicks, _X, _Y, 0)
+            Move = New MouseEventArgs(_Button, _Clicks, _X, _Y, 0)
 
 
             ' wParam is passed unchanged as ID. The three touch handlers below never read ID.
-            RaiseEvent TouchUpDate(Me, Up, m.WParam)
+            RaiseEvent TouchUpDate(Me, Move, m.WParam)
 
             m.Result = New IntPtr(0)
 
         ElseIf m.Msg = WM_POINTERDOWN Then
             'WM_POINTERDOWN
-            Dim _Button As MouseButtons = 2 ^ 20
+            Dim _Button As MouseButtons = MouseButtons.Left
             Dim _Clicks As Integer = 1
             Dim _X As Integer = LOWORD(m.LParam.ToInt32) - Me.Left
             Dim _Y As Integer = HIWORD(m.LParam.ToInt32) - Me.Top
@@ -110,12 +110,12 @@ Public Class Form1
 
         ElseIf m.Msg = WM_POINTERUP Then
             'WM_POINTERUP
-            Dim _Button2 As MouseButtons = 2 ^ 20
-            Dim _Clicks2 As Integer = 1
-            Dim _X2 As Integer = LOWORD(m.LParam.ToInt32) - Me.Left
-            Dim _Y2 As Integer = HIWORD(m.LParam.ToInt32) - Me.Top
-            Move = New MouseEventArgs(_Button2, _Clicks2, _X2, _Y2, 0)
-            RaiseEvent TouchUp(Me, Move, m.WParam)
+            Dim _Button As MouseButtons = MouseButtons.Left
+            Dim _Clicks As Integer = 1
+            Dim _X As Integer = LOWORD(m.LParam.ToInt32) - Me.Left
+            Dim _Y As Integer = HIWORD(m.LParam.ToInt32) - Me.Top
+            Up = New MouseEventArgs(_Button, _Clicks, _X, _Y, 0)
+            RaiseEvent TouchUp(Me, Up, m.WParam)
             m.Result = New IntPtr(0)
 
         ElseIf m.Msg = WM_LBUTTONDOWN Then
@@ -151,19 +151,19 @@ Public Class Form1
 
 
     Public Sub LayeredWindowCreate()
-        Dim VP_LayeredWindow As Integer = Me.BackColor.ToArgb
+        Dim ColorKey As Integer = Me.BackColor.ToArgb
         Const WS_EX_LAYERED As Integer = &H80000
         Const LWA_COLORKEY As Integer = &H1
         Const LWA_ALPHA As Integer = &H2
         Const GWL_EXSTYLE As Integer = -20
 
-        Dim a_long As Integer = GetWindowLong(Me.Handle, GWL_EXSTYLE)
-        a_long = a_long Or WS_EX_LAYERED
-        SetWindowLong(Me.Handle, GWL_EXSTYLE, a_long)
+        Dim ExStyle As Integer = GetWindowLong(Me.Handle, GWL_EXSTYLE)
+        ExStyle = ExStyle Or WS_EX_LAYERED
+        SetWindowLong(Me.Handle, GWL_EXSTYLE, ExStyle)
         ' With LWA_COLORKEY, pixels exactly equal to BackColor (white) become fully see-through,
         ' including white pixels inside button images. LWA_ALPHA sets the opacity of everything
         ' else. SettingOpacity 0.8 gives 204 of 255.
-        Dim layeredreturn As Integer = SetLayeredWindowAttributes(Me.Handle, VP_LayeredWindow, Form_start.SettingOpacity * 255, LWA_COLORKEY Or LWA_ALPHA)
+        SetLayeredWindowAttributes(Me.Handle, ColorKey, Form_start.SettingOpacity * 255, LWA_COLORKEY Or LWA_ALPHA)
     End Sub
 
     Private Sub Form1_TouchDown(sender As Object, e As MouseEventArgs, ByVal ID As Integer) Handles Me.TouchDown
@@ -429,8 +429,8 @@ Public Class Form1
                         Next
                         g.Dispose()
                         g = Nothing
-                        Dim OldBackGrand As Image = CType(Me.PictureBox1.Controls(ai), PictureBox).BackgroundImage
-                        CType(Me.PictureBox1.Controls(ai), PictureBox).BackgroundImage = BackGrandPictureBoxTransparent
+                        Dim OldBackGrand As Image = Me.PictureBox1.Controls(ai).BackgroundImage
+                        Me.PictureBox1.Controls(ai).BackgroundImage = BackGrandPictureBoxTransparent
                         ' The copy made on an earlier paint is freed; the button's own bitmap stays.
                         If OldBackGrand IsNot Nothing AndAlso OldBackGrand IsNot Me.ButtonPictureBoxBitmap(Me.PictureBox1.Controls(ai).Tag) Then OldBackGrand.Dispose()
 
