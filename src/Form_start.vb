@@ -45,7 +45,7 @@ Public Class Form_start
     Dim Skin_Form_Visible As Boolean = True
     Public SettingOpacity As Double
     Dim PictureBox_Menu_Label As Label
-    Dim Timer1_Tick_Count As Integer
+    Dim Timer_MenuOpen_Tick_Count As Integer
 
 #End Region
 
@@ -121,7 +121,6 @@ Public Class Form_start
         ' skin in SKINPPATH.
         If Not currentScreenBound.Equals(newScreenBound) Then
             Dim Xmax As Integer = Screen.GetBounds(Me).Width
-            Dim Ymax As Integer = Screen.GetBounds(Me).Height
             Me.Location = New Point(Xmax - Me.Width, 0)
 
 
@@ -180,9 +179,6 @@ Public Class Form_start
 
     ''■メニューのイベント
     Private Sub ListBox1_MouseUp(sender As Object, e As MouseEventArgs) Handles ListBox1.MouseUp
-        Dim ListBox1_X As Integer = e.X - ListBox1.Left
-        Dim ListBox1_Y As Integer = e.Y - ListBox1.Top
-        Dim Click_Listbox_Index As Integer = ListBox1.IndexFromPoint(New Point(ListBox1_X, ListBox1_Y))
         Dim LB_SelectedItem As String
         If Not ListBox1.SelectedIndex = -1 Then
             LB_SelectedItem = DictionaryEntryItem.HideItem(ListBox1.SelectedItem)
@@ -265,9 +261,8 @@ Public Class Form_start
         ' animation leaves the menu opening.
         If PictureBox_Menu.BorderStyle = BorderStyle.FixedSingle AndAlso Not Timer_MenuOpen.Enabled Then
             Timer_MenuOpen.Stop()
-            Timer1_Tick_Count = 0
+            Timer_MenuOpen_Tick_Count = 0
 
-            Dim ListBox1_X As Integer = e.X - ListBox1.Left
             Dim ListBox1_Y As Integer = e.Y - ListBox1.Top
             If Not ListBox1.SelectedIndex = -1 Then
                 ListBox1_MouseUp(sender, e)
@@ -297,13 +292,13 @@ Public Class Form_start
     ''' grow the form, and tick 8 fills the list and stops the timer. The increment at the end
     ''' leaves the count at 1, and TouchUp resets it to 0.
     ''' </summary>
-    Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer_MenuOpen.Tick
-        Dim ListBox As Integer
-        If Timer1_Tick_Count >= 8 Then
+    Private Sub Timer_MenuOpen_Tick(sender As Object, e As EventArgs) Handles Timer_MenuOpen.Tick
+        Dim ItemIndex As Integer
+        If Timer_MenuOpen_Tick_Count >= 8 Then
 
 
             Timer_MenuOpen.Stop()
-            Timer1_Tick_Count = 0
+            Timer_MenuOpen_Tick_Count = 0
             ListBox1.SuspendLayout()
 
             ''skin_main_INI設定読み込み
@@ -344,9 +339,9 @@ Public Class Form_start
             If HideSkinPath IsNot Nothing Then
                 For SavedHideSkinPath_Count = 0 To HideSkinPath.Count - 1 Step 1
                     Dim TargetHideSkinPath As String = HideSkinPath(SavedHideSkinPath_Count)
-                    For ListBox = 0 To ListBox1.Items.Count - 1
-                        If LCase(DictionaryEntryItem.HideItem(ListBox1.Items(ListBox))) = LCase(AppPathAdd & TargetHideSkinPath) Then
-                            ListBox1.Items.RemoveAt(ListBox)
+                    For ItemIndex = 0 To ListBox1.Items.Count - 1
+                        If LCase(DictionaryEntryItem.HideItem(ListBox1.Items(ItemIndex))) = LCase(AppPathAdd & TargetHideSkinPath) Then
+                            ListBox1.Items.RemoveAt(ItemIndex)
                             Exit For
                         End If
                     Next
@@ -354,12 +349,12 @@ Public Class Form_start
             End If
 
             Dim Selected As Integer
-            For ListBox = 0 To ListBox1.Items.Count - 1
+            For ItemIndex = 0 To ListBox1.Items.Count - 1
                 ' SKINPPATH(0) is stored without AppPathAdd, so the prefix is added back before
                 ' the case-insensitive compare.
-                If LCase(AppPathAdd & SKINPPATH(0)) = LCase(DictionaryEntryItem.HideItem(ListBox1.Items(ListBox))) Then
+                If LCase(AppPathAdd & SKINPPATH(0)) = LCase(DictionaryEntryItem.HideItem(ListBox1.Items(ItemIndex))) Then
                     ListBox1.ClearSelected()
-                    ListBox1.SelectedItem = ListBox1.Items(ListBox)
+                    ListBox1.SelectedItem = ListBox1.Items(ItemIndex)
                     Selected = 1
                     Exit For
                 End If
@@ -372,7 +367,7 @@ Public Class Form_start
             End If
             ListBox1.ResumeLayout()
             ListBox1.Visible = True
-        ElseIf Timer1_Tick_Count >= 3 Then 'Picturebox open
+        ElseIf Timer_MenuOpen_Tick_Count >= 3 Then 'Picturebox open
             Me.SuspendLayout()
             PictureBox_Menu.SuspendLayout()
             PictureBox_Close.SuspendLayout()
@@ -385,12 +380,12 @@ Public Class Form_start
                 ' The scale (count - 2) / 5 runs from 0.2 to 1.0. At 1.0 on a 1920x1080 screen
                 ' this gives 480x540. VB's / is floating-point division and is rounded when the
                 ' Size is built.
-                Me.Size = New Size(Ymax / 9 * 4 * ((Timer1_Tick_Count - 2) / 5), Ymax * 0.5 * ((Timer1_Tick_Count - 2) / 5))
+                Me.Size = New Size(Ymax / 9 * 4 * ((Timer_MenuOpen_Tick_Count - 2) / 5), Ymax * 0.5 * ((Timer_MenuOpen_Tick_Count - 2) / 5))
                 Me.Left = Xmax - Me.Width
                 PictureBox_Menu.Width = Me.Width - PictureBox_Close.Width
                 PictureBox_Close.Left = Me.Width - PictureBox_Close.Width
             Else
-                Me.Size = New Size(Xmax / 9 * 4 * ((Timer1_Tick_Count - 2) / 5), Xmax * 0.5 * ((Timer1_Tick_Count - 2) / 5))
+                Me.Size = New Size(Xmax / 9 * 4 * ((Timer_MenuOpen_Tick_Count - 2) / 5), Xmax * 0.5 * ((Timer_MenuOpen_Tick_Count - 2) / 5))
                 Me.Left = Xmax - Me.Width
                 PictureBox_Menu.Width = Me.Width - PictureBox_Close.Width
                 PictureBox_Close.Left = Me.Width - PictureBox_Close.Width
@@ -402,7 +397,7 @@ Public Class Form_start
             PictureBox_Close.ResumeLayout()
             Me.ResumeLayout()
         End If
-        Timer1_Tick_Count += 1
+        Timer_MenuOpen_Tick_Count += 1
     End Sub
 #End Region
 
@@ -410,7 +405,7 @@ Public Class Form_start
     ''' Every 500 ms, all open forms are reasserted as topmost (-1, with &amp;H3 meaning no move and
     ''' no size). This is skipped while a skin is loading or the menu is held.
     ''' </summary>
-    Private Sub Timer1_Tick_1(sender As Object, e As EventArgs) Handles Timer1.Tick
+    Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
         If SkinLoadingGo = 1 Then
             Exit Sub
         ElseIf PictureBox_Menu.BackColor = Color.DeepSkyBlue Then
