@@ -247,7 +247,7 @@ Public Class Form_config
         Me.TempMyPictureBox_SizeDown.BackgroundImage = PictureBox_SizeDown.BackgroundImage
         Me.TempMyPictureBox_SizeDown.Tag = PictureBox_SizeDown.Tag
         PictureBox_SizeDown.Visible = False
-        'サイオズ　上
+        'サイズ　上
         TempMyPictureBox_SizeUp = New MyPictureBox_Size
         Me.TempMyPictureBox_SizeUp.Name = "MyPictureBox_SizeUp"
         GroupBox3.Controls.Add(Me.TempMyPictureBox_SizeUp)
@@ -408,19 +408,19 @@ Public Class Form_config
 
         Dim ItemSkinFile As String
         Dim ItemSkinFileTempName As String
-        Dim TempClassTempFile As Integer
-        Dim ii_int As Integer
+        Dim SaveFound As Integer
+        Dim SkinNo As Integer
         ' For each listed skin, this finds the setting_skinNN slot, from 00 to 99, that names it.
-        ' The scan stops at the first missing slot, so slots must be numbered without gaps. ii_int
+        ' The scan stops at the first missing slot, so slots must be numbered without gaps. SkinNo
         ' keeps the matched slot number for the key names read below.
         For i = 0 To CheckedListBox_skin.Items.Count - 1
             ItemSkinFile = DictionaryEntryItem.HideItem(CheckedListBox_skin.Items.Item(i))
-            TempClassTempFile = 0
+            SaveFound = 0
             If ItemSkinFile <> Nothing Then
-                For ii_int = 0 To 99
-                    ItemSkinFileTempName = main_INI.Read("setting_skin" & Format(ii_int, "00"), Nothing)
+                For SkinNo = 0 To 99
+                    ItemSkinFileTempName = main_INI.Read("setting_skin" & Format(SkinNo, "00"), Nothing)
                     If LCase(ItemSkinFile) = LCase(AppPathAdd & ItemSkinFileTempName) Then
-                        TempClassTempFile = 1
+                        SaveFound = 1
                         Exit For
                     End If
                     If ItemSkinFileTempName = Nothing Then
@@ -428,7 +428,7 @@ Public Class Form_config
                     End If
                 Next
             End If
-            If TempClassTempFile = 1 Then
+            If SaveFound = 1 Then
                 '一時退避が見つかったら今開いているフォルダ保存
                 If i > TempSaveClassList.Length - 1 Then
                     ReDim Preserve TempSaveClassList(i)
@@ -436,18 +436,18 @@ Public Class Form_config
                 TempSaveClassList(i) = New Form_configSave_Class
                 TempSaveClassList(i).Path = ItemSkinFile
                 'unanchored座標
-                TempSaveClassList(i).left = main_INI.Read("skin" & Format(ii_int, "00") & "_left", "0d%")
-                TempSaveClassList(i).top = main_INI.Read("skin" & Format(ii_int, "00") & "_top", "0d%")
-                TempSaveClassList(i).Size = main_INI.Read("skin" & Format(ii_int, "00") & "_size", "1")
-                Dim i04 As Integer
+                TempSaveClassList(i).left = main_INI.Read("skin" & Format(SkinNo, "00") & "_left", "0d%")
+                TempSaveClassList(i).top = main_INI.Read("skin" & Format(SkinNo, "00") & "_top", "0d%")
+                TempSaveClassList(i).Size = main_INI.Read("skin" & Format(SkinNo, "00") & "_size", "1")
+                Dim FormNo As Integer
                 ' Forms 00 to 15 are read until one has no button keys. Buttons 000 to 255 are
                 ' counted first to size the array.
-                For i04 = 0 To 15
+                For FormNo = 0 To 15
                     Dim buttonsaveCount As Integer
                     buttonsaveCount = 0
-                    Dim ib_int04 As Integer
-                    For ii_int04 = 0 To 255
-                        ItemSkinFileTempName = main_INI.Read("skin" & Format(ii_int, "00") & "_form" & Format(i04, "00") & "_button" & Format(ii_int04, "000") & "_assign", Nothing)
+                    Dim ButtonNo As Integer
+                    For ButtonNo = 0 To 255
+                        ItemSkinFileTempName = main_INI.Read("skin" & Format(SkinNo, "00") & "_form" & Format(FormNo, "00") & "_button" & Format(ButtonNo, "000") & "_assign", Nothing)
                         If ItemSkinFileTempName <> Nothing Then
                             buttonsaveCount = buttonsaveCount + 1
                         End If
@@ -455,22 +455,22 @@ Public Class Form_config
                     If buttonsaveCount = 0 Then
                         Exit For
                     End If
-                    ReDim Preserve TempSaveClassList(i).Form(i04)
-                    TempSaveClassList(i).Form(i04) = New Form_configSave_Class.Button_Class
+                    ReDim Preserve TempSaveClassList(i).Form(FormNo)
+                    TempSaveClassList(i).Form(FormNo) = New Form_configSave_Class.Button_Class
                     ' Rows are sized by the count of keys found but filled by button number, so
                     ' numbers must run from 000 upward without gaps. Each value needs at least
                     ' four comma-separated fields.
-                    ReDim Preserve TempSaveClassList(i).Form(i04).Button_assign_SaveBefore(buttonsaveCount - 1, 3)
-                    TempSaveClassList(i).Form(i04).ButtonCount = buttonsaveCount
-                    For ib_int04 = 0 To 255
-                        ItemSkinFileTempName = main_INI.Read("skin" & Format(ii_int, "00") & "_form" & Format(i04, "00") & "_button" & Format(ib_int04, "000") & "_assign", Nothing)
+                    ReDim Preserve TempSaveClassList(i).Form(FormNo).Button_assign_SaveBefore(buttonsaveCount - 1, 3)
+                    TempSaveClassList(i).Form(FormNo).ButtonCount = buttonsaveCount
+                    For ButtonNo = 0 To 255
+                        ItemSkinFileTempName = main_INI.Read("skin" & Format(SkinNo, "00") & "_form" & Format(FormNo, "00") & "_button" & Format(ButtonNo, "000") & "_assign", Nothing)
                         If ItemSkinFileTempName <> Nothing Then
                             Dim ItemSkinFileTempNameSplit() As String
                             ItemSkinFileTempNameSplit = Split(ItemSkinFileTempName, ",")
-                            TempSaveClassList(i).Form(i04).Button_assign_SaveBefore(ib_int04, 0) = ItemSkinFileTempNameSplit(0)
-                            TempSaveClassList(i).Form(i04).Button_assign_SaveBefore(ib_int04, 1) = ItemSkinFileTempNameSplit(1)
-                            TempSaveClassList(i).Form(i04).Button_assign_SaveBefore(ib_int04, 2) = ItemSkinFileTempNameSplit(2)
-                            TempSaveClassList(i).Form(i04).Button_assign_SaveBefore(ib_int04, 3) = ItemSkinFileTempNameSplit(3)
+                            TempSaveClassList(i).Form(FormNo).Button_assign_SaveBefore(ButtonNo, 0) = ItemSkinFileTempNameSplit(0)
+                            TempSaveClassList(i).Form(FormNo).Button_assign_SaveBefore(ButtonNo, 1) = ItemSkinFileTempNameSplit(1)
+                            TempSaveClassList(i).Form(FormNo).Button_assign_SaveBefore(ButtonNo, 2) = ItemSkinFileTempNameSplit(2)
+                            TempSaveClassList(i).Form(FormNo).Button_assign_SaveBefore(ButtonNo, 3) = ItemSkinFileTempNameSplit(3)
                         End If
                     Next
                 Next
@@ -480,38 +480,38 @@ Public Class Form_config
         ' Second pass. Saved skins that match no listed folder are appended after the list slots,
         ' so saving writes them back instead of dropping them. Unlike the first pass, this one
         ' does not stop at a missing slot.
-        For ii_int = 0 To 99
-            ItemSkinFile = main_INI.Read("setting_skin" & Format(ii_int, "00"), Nothing)
+        For SkinNo = 0 To 99
+            ItemSkinFile = main_INI.Read("setting_skin" & Format(SkinNo, "00"), Nothing)
             If ItemSkinFile <> Nothing Then
-                TempClassTempFile = 0
+                SaveFound = 0
                 If ItemSkinFile <> Nothing Then
                     For i = 0 To TempSaveClassList.Length - 1
                         If TempSaveClassList(i) Is Nothing = False Then
                             ItemSkinFileTempName = TempSaveClassList(i).Path
                             If LCase(AppPathAdd & ItemSkinFile) = LCase(ItemSkinFileTempName) Then
-                                TempClassTempFile = 1
+                                SaveFound = 1
                                 Exit For
                             End If
                         End If
                     Next
                 End If
-                If TempClassTempFile = 0 Then
+                If SaveFound = 0 Then
                     ' When the search finds nothing, i has run to TempSaveClassList.Length, so
                     ' this adds one slot at the end: length 3 becomes 4.
                     ReDim Preserve TempSaveClassList(i)
                     TempSaveClassList(i) = New Form_configSave_Class
                     TempSaveClassList(i).Path = AppPathAdd & ItemSkinFile
                     'unanchored座標
-                    TempSaveClassList(i).left = main_INI.Read("skin" & Format(ii_int, "00") & "_left", "0d%")
-                    TempSaveClassList(i).top = main_INI.Read("skin" & Format(ii_int, "00") & "_top", "0d%")
-                    TempSaveClassList(i).Size = main_INI.Read("skin" & Format(ii_int, "00") & "_size", "1")
-                    Dim i04 As Integer
-                    For i04 = 0 To 15
+                    TempSaveClassList(i).left = main_INI.Read("skin" & Format(SkinNo, "00") & "_left", "0d%")
+                    TempSaveClassList(i).top = main_INI.Read("skin" & Format(SkinNo, "00") & "_top", "0d%")
+                    TempSaveClassList(i).Size = main_INI.Read("skin" & Format(SkinNo, "00") & "_size", "1")
+                    Dim FormNo As Integer
+                    For FormNo = 0 To 15
                         Dim buttonsaveCount As Integer
                         buttonsaveCount = 0
-                        Dim ib_int04 As Integer
-                        For ii_int04 = 0 To 255
-                            ItemSkinFileTempName = main_INI.Read("skin" & Format(ii_int, "00") & "_form" & Format(i04, "00") & "_button" & Format(ii_int04, "000") & "_assign", Nothing)
+                        Dim ButtonNo As Integer
+                        For ButtonNo = 0 To 255
+                            ItemSkinFileTempName = main_INI.Read("skin" & Format(SkinNo, "00") & "_form" & Format(FormNo, "00") & "_button" & Format(ButtonNo, "000") & "_assign", Nothing)
                             If ItemSkinFileTempName <> Nothing Then
                                 buttonsaveCount = buttonsaveCount + 1
                             End If
@@ -519,19 +519,19 @@ Public Class Form_config
                         If buttonsaveCount = 0 Then
                             Exit For
                         End If
-                        ReDim Preserve TempSaveClassList(i).Form(i04)
-                        TempSaveClassList(i).Form(i04) = New Form_configSave_Class.Button_Class
-                        ReDim Preserve TempSaveClassList(i).Form(i04).Button_assign_SaveBefore(buttonsaveCount - 1, 3)
-                        TempSaveClassList(i).Form(i04).ButtonCount = buttonsaveCount
-                        For ib_int04 = 0 To 255
-                            ItemSkinFileTempName = main_INI.Read("skin" & Format(ii_int, "00") & "_form" & Format(i04, "00") & "_button" & Format(ib_int04, "000") & "_assign", Nothing)
+                        ReDim Preserve TempSaveClassList(i).Form(FormNo)
+                        TempSaveClassList(i).Form(FormNo) = New Form_configSave_Class.Button_Class
+                        ReDim Preserve TempSaveClassList(i).Form(FormNo).Button_assign_SaveBefore(buttonsaveCount - 1, 3)
+                        TempSaveClassList(i).Form(FormNo).ButtonCount = buttonsaveCount
+                        For ButtonNo = 0 To 255
+                            ItemSkinFileTempName = main_INI.Read("skin" & Format(SkinNo, "00") & "_form" & Format(FormNo, "00") & "_button" & Format(ButtonNo, "000") & "_assign", Nothing)
                             If ItemSkinFileTempName <> Nothing Then
                                 Dim ItemSkinFileTempNameSplit() As String
                                 ItemSkinFileTempNameSplit = Split(ItemSkinFileTempName, ",")
-                                TempSaveClassList(i).Form(i04).Button_assign_SaveBefore(ib_int04, 0) = ItemSkinFileTempNameSplit(0)
-                                TempSaveClassList(i).Form(i04).Button_assign_SaveBefore(ib_int04, 1) = ItemSkinFileTempNameSplit(1)
-                                TempSaveClassList(i).Form(i04).Button_assign_SaveBefore(ib_int04, 2) = ItemSkinFileTempNameSplit(2)
-                                TempSaveClassList(i).Form(i04).Button_assign_SaveBefore(ib_int04, 3) = ItemSkinFileTempNameSplit(3)
+                                TempSaveClassList(i).Form(FormNo).Button_assign_SaveBefore(ButtonNo, 0) = ItemSkinFileTempNameSplit(0)
+                                TempSaveClassList(i).Form(FormNo).Button_assign_SaveBefore(ButtonNo, 1) = ItemSkinFileTempNameSplit(1)
+                                TempSaveClassList(i).Form(FormNo).Button_assign_SaveBefore(ButtonNo, 2) = ItemSkinFileTempNameSplit(2)
+                                TempSaveClassList(i).Form(FormNo).Button_assign_SaveBefore(ButtonNo, 3) = ItemSkinFileTempNameSplit(3)
                             End If
                         Next
                     Next
@@ -610,10 +610,10 @@ Public Class Form_config
         Dim i As Integer
         Dim buff As String
         Dim iii As Integer
-        Dim LL As Integer
+        Dim SkinNo As Integer
         Dim HideCount As Integer
-        Dim mm As Integer
-        Dim i04 As Integer
+        Dim BlankLineWritten As Integer
+        Dim ButtonNo As Integer
 
         ' Opacity is stored as a whole percent, so 0.4 is written as 40.
         main_INI.Write(CInt(Form_start.SettingOpacity * 100), "opacity")
@@ -626,12 +626,12 @@ Public Class Form_config
         main_INI.Write(buff, "config_skinpreview")
         ' Paths are stored with AppPathAdd removed; Load adds it back before comparing.
         main_INI.Write(Replace(DictionaryEntryItem.HideItem(CheckedListBox_skin.SelectedItem), AppPathAdd, Nothing), "skin")
-        LL = 0
+        SkinNo = 0
         For i = 0 To CheckedListBox_skin.Items.Count - 1
             If CheckedListBox_skin.GetItemCheckState(i) = CheckState.Unchecked Then
-                If mm = 0 Then
+                If BlankLineWritten = 0 Then
                     main_INI.Write(Nothing, Nothing)
-                    mm = 1
+                    BlankLineWritten = 1
                 End If
                 ' Unchecked skins are numbered listhide_skin00 upward in list order, with no gaps.
                 main_INI.Write(Replace(DictionaryEntryItem.HideItem(CheckedListBox_skin.Items(i)), AppPathAdd, Nothing), "listhide_skin" & Format(HideCount, "00"))
@@ -646,25 +646,25 @@ Public Class Form_config
             For iii = 0 To TempSaveClassList.Length - 1
                 If TempSaveClassList(iii) Is Nothing = False Then
                     main_INI.Write(Nothing, Nothing)
-                    main_INI.Write(Replace(TempSaveClassList(iii).Path, AppPathAdd, Nothing), "setting_skin" & Format(LL, "00"))
+                    main_INI.Write(Replace(TempSaveClassList(iii).Path, AppPathAdd, Nothing), "setting_skin" & Format(SkinNo, "00"))
                     'unanchored座標
-                    main_INI.Write(TempSaveClassList(iii).left, "skin" & Format(LL, "00") & "_left")
-                    main_INI.Write(TempSaveClassList(iii).top, "skin" & Format(LL, "00") & "_top")
-                    main_INI.Write(TempSaveClassList(iii).Size, "skin" & Format(LL, "00") & "_size")
+                    main_INI.Write(TempSaveClassList(iii).left, "skin" & Format(SkinNo, "00") & "_left")
+                    main_INI.Write(TempSaveClassList(iii).top, "skin" & Format(SkinNo, "00") & "_top")
+                    main_INI.Write(TempSaveClassList(iii).Size, "skin" & Format(SkinNo, "00") & "_size")
                     If TempSaveClassList(iii).Form Is Nothing = False Then
                         For i = 0 To TempSaveClassList(iii).Form.Length - 1
-                            For i04 = 0 To TempSaveClassList(iii).Form(i).ButtonCount - 1
-                                buff = "skin" & Format(LL, "00") & "_form" & Format(i, "00") & "_button" & Format(i04, "000") & "_assign"
+                            For ButtonNo = 0 To TempSaveClassList(iii).Form(i).ButtonCount - 1
+                                buff = "skin" & Format(SkinNo, "00") & "_form" & Format(i, "00") & "_button" & Format(ButtonNo, "000") & "_assign"
                                 Dim buff2 As String
-                                buff2 = TempSaveClassList(iii).Form(i).Button_assign_SaveBefore(i04, 0) & "," & _
-                                        TempSaveClassList(iii).Form(i).Button_assign_SaveBefore(i04, 1) & "," & _
-                                        TempSaveClassList(iii).Form(i).Button_assign_SaveBefore(i04, 2) & "," & _
-                                        TempSaveClassList(iii).Form(i).Button_assign_SaveBefore(i04, 3)
+                                buff2 = TempSaveClassList(iii).Form(i).Button_assign_SaveBefore(ButtonNo, 0) & "," & _
+                                        TempSaveClassList(iii).Form(i).Button_assign_SaveBefore(ButtonNo, 1) & "," & _
+                                        TempSaveClassList(iii).Form(i).Button_assign_SaveBefore(ButtonNo, 2) & "," & _
+                                        TempSaveClassList(iii).Form(i).Button_assign_SaveBefore(ButtonNo, 3)
                                 main_INI.Write(buff2, buff)
                             Next
                         Next
                     End If
-                    LL = LL + 1
+                    SkinNo = SkinNo + 1
                 End If
             Next
         End If
@@ -694,7 +694,7 @@ Public Class Form_config
     ''' CheckBox_Preview has AutoCheck off in the designer, so this handler flips Checked itself.
     ''' Turning AutoCheck on would flip it twice per click.
     ''' </summary>
-    Private Sub CheckBox1_Click(sender As Object, e As EventArgs) Handles CheckBox_Preview.Click
+    Private Sub CheckBox_Preview_Click(sender As Object, e As EventArgs) Handles CheckBox_Preview.Click
         If CheckBox_Preview.Checked = True Then
             CheckBox_Preview.Checked = False
             Form1_VisibleChange(False)
@@ -731,7 +731,6 @@ Public Class Form_config
     ''' </summary>
     Private Sub PictureBox_SizeDown_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs)
         Dim i As Integer
-        Dim buff As Double
         Dim DownUp As Integer
         Dim selectsender As MyPictureBox_Size
         selectsender = DirectCast(sender, MyPictureBox_Size)
@@ -743,11 +742,9 @@ Public Class Form_config
             tempMonitorHeight = Screen.GetBounds(Skin_Form(i)).Height
             Dim tempRectangle As Rectangle
             If DownUp = 1 Then
-                buff = Skin_Form(i).sizechange_Size - 0.01
-                Skin_Form(i).sizechange_Size = buff
+                Skin_Form(i).sizechange_Size = Skin_Form(i).sizechange_Size - 0.01
             ElseIf DownUp = 2 Then
-                buff = Skin_Form(i).sizechange_Size + 0.01
-                Skin_Form(i).sizechange_Size = buff
+                Skin_Form(i).sizechange_Size = Skin_Form(i).sizechange_Size + 0.01
             End If
             ' Button scale factors follow the new size. Buttons and detection areas below are
             ' placed from their default rectangles times these factors.
@@ -974,10 +971,8 @@ Public Class Form_config
                 temp_leftInt = Skin_Form(i).DefaultWidth * (temp_leftInt / 100)
             ElseIf temp_leftStr Like "*px" Then
                 Skin_Form(i).movechange_left = temp_leftInt & "px"
-                temp_leftInt = temp_leftInt
             ElseIf IsNumeric(temp_leftStr) = True Then
                 Skin_Form(i).movechange_left = "" & temp_leftInt
-                temp_leftInt = temp_leftInt
             End If
             If temp_topStr Like "*d%" Then
                 Skin_Form(i).movechange_top = temp_topInt & "d%"
@@ -987,10 +982,8 @@ Public Class Form_config
                 temp_topInt = Skin_Form(i).DefaultHeight * (temp_topInt / 100)
             ElseIf temp_topStr Like "*px" Then
                 Skin_Form(i).movechange_top = temp_topInt & "px"
-                temp_topInt = temp_topInt
             ElseIf IsNumeric(temp_topStr) = True Then
                 Skin_Form(i).movechange_top = temp_topInt
-                temp_topInt = temp_topInt
             End If
 
 
@@ -1043,7 +1036,7 @@ Public Class Form_config
             TempSaveClassList(ListInt).left = Skin_Form(i).movechange_left
             TempSaveClassList(ListInt).top = Skin_Form(i).movechange_top
             ' The label shows top after ↓ and left after →, in the saved text form.
-            Label_Move.Text = "↓：" & Skin_Form(i).movechange_top & Chr(13) & Chr(10) & "→：" & Skin_Form(i).movechange_left
+            Label_Move.Text = "↓：" & Skin_Form(i).movechange_top & vbCrLf & "→：" & Skin_Form(i).movechange_left
         Next
     End Sub
 End Class
