@@ -16,7 +16,7 @@ Public Class Form_keyconfig
     ''' Restores the scroll position saved on Deactivate; (0,0) means nothing was saved or the panel
     ''' sat at the top.
     ''' </summary>
-    Private Sub Form1_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+    Private Sub Form_keyconfig_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
 
         '画面が貼り付いている場合、ここで最後にスクロールした位置だけ一瞬移動する。
         If PanelScrollLocation.X = 0 AndAlso PanelScrollLocation.Y = 0 Then
@@ -28,7 +28,7 @@ Public Class Form_keyconfig
         Panel1.AutoScrollPosition = New Point(-PanelScrollLocation.X, -PanelScrollLocation.Y)
     End Sub
 
-    Private Sub Form1_Deactivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Deactivate
+    Private Sub Form_keyconfig_Deactivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Deactivate
         PanelScrollLocation = Panel1.AutoScrollPosition
     End Sub
 
@@ -38,7 +38,7 @@ Public Class Form_keyconfig
     ''' </summary>
     Private Sub Button_SaveClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_SaveClose.Click
         Dim row As Integer
-        Dim colmun As Integer
+        Dim FormIndex As Integer
 
         If Form_config.TempSaveClassList(CheckedListBox_skin_SelectIndex) Is Nothing Then
             Form_config.TempSaveClassList(CheckedListBox_skin_SelectIndex) = New Form_configSave_Class
@@ -60,17 +60,17 @@ Public Class Form_keyconfig
             Form_config.TempSaveClassList(CheckedListBox_skin_SelectIndex).Form(row).ButtonCount = Skin_Form(row).ButtonPictureBox.Length
         Next row
 
-        Dim l As Integer
+        Dim ButtonIndex As Integer
 
         ' Each row carries its own form and button index, so its four keys go back to the slot
         ' they were loaded from.
         For row = 0 To keyconfig_panel.Length - 1
-            colmun = keyconfig_panel(row).KeyFormIndex
-            l = keyconfig_panel(row).KeyButtonIndex
-            Form_config.TempSaveClassList(CheckedListBox_skin_SelectIndex).Form(colmun).Button_assign_SaveBefore(l, 0) = keyconfig_panel(row).KeyRawAssign(0)
-            Form_config.TempSaveClassList(CheckedListBox_skin_SelectIndex).Form(colmun).Button_assign_SaveBefore(l, 1) = keyconfig_panel(row).KeyRawAssign(1)
-            Form_config.TempSaveClassList(CheckedListBox_skin_SelectIndex).Form(colmun).Button_assign_SaveBefore(l, 2) = keyconfig_panel(row).KeyRawAssign(2)
-            Form_config.TempSaveClassList(CheckedListBox_skin_SelectIndex).Form(colmun).Button_assign_SaveBefore(l, 3) = keyconfig_panel(row).KeyRawAssign(3)
+            FormIndex = keyconfig_panel(row).KeyFormIndex
+            ButtonIndex = keyconfig_panel(row).KeyButtonIndex
+            Form_config.TempSaveClassList(CheckedListBox_skin_SelectIndex).Form(FormIndex).Button_assign_SaveBefore(ButtonIndex, 0) = keyconfig_panel(row).KeyRawAssign(0)
+            Form_config.TempSaveClassList(CheckedListBox_skin_SelectIndex).Form(FormIndex).Button_assign_SaveBefore(ButtonIndex, 1) = keyconfig_panel(row).KeyRawAssign(1)
+            Form_config.TempSaveClassList(CheckedListBox_skin_SelectIndex).Form(FormIndex).Button_assign_SaveBefore(ButtonIndex, 2) = keyconfig_panel(row).KeyRawAssign(2)
+            Form_config.TempSaveClassList(CheckedListBox_skin_SelectIndex).Form(FormIndex).Button_assign_SaveBefore(ButtonIndex, 3) = keyconfig_panel(row).KeyRawAssign(3)
         Next row
 
         Me.Close()
@@ -86,11 +86,11 @@ Public Class Form_keyconfig
     ''' </summary>
     Private Sub keyconfig_panel_Load(ByVal Send_StartOrDefault As Integer)
         Dim Tempint As Integer
-        Dim TempFontSizeInt As Single
+        Dim TempFontSize As Single
         Dim TempString As String
 
-        Dim misreadArray As Integer 'SaveSkinを読み込む場所、０スタート、-1でスキップ
-        Dim file_misreadArray As Integer '０スタート
+        Dim SaveSkinIndex As Integer 'SaveSkinを読み込む場所、０スタート、-1でスキップ
+        Dim PanelIndex As Integer '０スタート
         Dim ButtonNumberArray() As Integer
         Dim FormNumberArray() As Integer
         Dim ButtonLabelArray() As String
@@ -103,156 +103,156 @@ Public Class Form_keyconfig
 
         ' Flattens forms and buttons into one list. Two forms with 3 and 2 buttons give 5 rows:
         ' (0,0),(0,1),(0,2),(1,0),(1,1).
-        For mastertempint = 0 To Skin_Form.Length - 1
-            For masterbuttonint = 0 To Skin_Form(mastertempint).ButtonName.Length - 1
+        For masterformint = 0 To Skin_Form.Length - 1
+            For masterbuttonint = 0 To Skin_Form(masterformint).ButtonName.Length - 1
                 If Send_StartOrDefault = 0 Then
                     ' Only the first load resizes keyconfig_panel; a reset keeps the existing
                     ' rows.
-                    ReDim Preserve keyconfig_panel(file_misreadArray)
+                    ReDim Preserve keyconfig_panel(PanelIndex)
                 End If
-                ReDim Preserve FormNumberArray(file_misreadArray)
-                ReDim Preserve ButtonNumberArray(file_misreadArray)
-                ReDim Preserve ButtonLabelArray(file_misreadArray)
-                FormNumberArray(file_misreadArray) = mastertempint
-                ButtonNumberArray(file_misreadArray) = masterbuttonint
-                ButtonLabelArray(file_misreadArray) = Skin_Form(mastertempint).ButtonName(masterbuttonint)
-                file_misreadArray = file_misreadArray + 1
+                ReDim Preserve FormNumberArray(PanelIndex)
+                ReDim Preserve ButtonNumberArray(PanelIndex)
+                ReDim Preserve ButtonLabelArray(PanelIndex)
+                FormNumberArray(PanelIndex) = masterformint
+                ButtonNumberArray(PanelIndex) = masterbuttonint
+                ButtonLabelArray(PanelIndex) = Skin_Form(masterformint).ButtonName(masterbuttonint)
+                PanelIndex = PanelIndex + 1
             Next masterbuttonint
-        Next mastertempint
+        Next masterformint
 
         ' Leaves room for the vertical scroll bar plus a 20 px margin.
         tempWidth = Panel1.ClientSize.Width - SystemInformation.VerticalScrollBarWidth - 20
 
         'SaveSkin読み込み？スルー？
-        Dim izime7 As Integer = 0
+        Dim SaveSkinFound As Integer = 0
         Try
             ' Saved entries are matched by skin path, ignoring case. On a match, GoTo leaves
-            ' misreadArray at that entry's index for the reads below.
-            For misreadArray = 0 To Form_config.TempSaveClassList.Length - 1
-                If Form_config.TempSaveClassList(misreadArray) Is Nothing Then
-                ElseIf LCase(CheckedListBox_skin_SelectPath) = LCase(Form_config.TempSaveClassList(misreadArray).Path) Then
-                    izime7 = 1
+            ' SaveSkinIndex at that entry's index for the reads below.
+            For SaveSkinIndex = 0 To Form_config.TempSaveClassList.Length - 1
+                If Form_config.TempSaveClassList(SaveSkinIndex) Is Nothing Then
+                ElseIf LCase(CheckedListBox_skin_SelectPath) = LCase(Form_config.TempSaveClassList(SaveSkinIndex).Path) Then
+                    SaveSkinFound = 1
                     GoTo TempSaveClassList_EXIT
                 End If
-            Next misreadArray
+            Next SaveSkinIndex
         Catch ex As Exception
         End Try
 
 TempSaveClassList_EXIT:
 
         ' The row counter is reused, restarting at 0.
-        For file_misreadArray = 0 To keyconfig_panel.Length - 1
+        For PanelIndex = 0 To keyconfig_panel.Length - 1
             If Send_StartOrDefault = 0 Then
-                keyconfig_panel(file_misreadArray) = New UserControl1
-                keyconfig_panel(file_misreadArray).Name = "keyconfig_panel" + CStr(file_misreadArray)
-                keyconfig_panel(file_misreadArray).KeyFormIndex = FormNumberArray(file_misreadArray)
-                keyconfig_panel(file_misreadArray).KeyButtonIndex = ButtonNumberArray(file_misreadArray)
-                keyconfig_panel(file_misreadArray).Index = file_misreadArray
+                keyconfig_panel(PanelIndex) = New UserControl1
+                keyconfig_panel(PanelIndex).Name = "keyconfig_panel" + CStr(PanelIndex)
+                keyconfig_panel(PanelIndex).KeyFormIndex = FormNumberArray(PanelIndex)
+                keyconfig_panel(PanelIndex).KeyButtonIndex = ButtonNumberArray(PanelIndex)
+                keyconfig_panel(PanelIndex).Index = PanelIndex
             End If
 
             If Send_StartOrDefault = 0 Then
-                If izime7 = 1 Then
+                If SaveSkinFound = 1 Then
                     'エラーを無視
                     Try
                         ' Any failure reading the saved slot, such as a missing Form or a shorter
                         ' array, falls back to the skin default for that slot.
-                        Tempint = Form_config.TempSaveClassList(misreadArray).Form(FormNumberArray(file_misreadArray)).Button_assign_SaveBefore(ButtonNumberArray(file_misreadArray), 0)
+                        Tempint = Form_config.TempSaveClassList(SaveSkinIndex).Form(FormNumberArray(PanelIndex)).Button_assign_SaveBefore(ButtonNumberArray(PanelIndex), 0)
                     Catch ex As Exception
-                        Tempint = Skin_Form(FormNumberArray(file_misreadArray)).Button_assign_default(ButtonNumberArray(file_misreadArray), 0)
+                        Tempint = Skin_Form(FormNumberArray(PanelIndex)).Button_assign_default(ButtonNumberArray(PanelIndex), 0)
                     End Try
                 Else
-                    Tempint = Skin_Form(FormNumberArray(file_misreadArray)).Button_assign_default(ButtonNumberArray(file_misreadArray), 0)
+                    Tempint = Skin_Form(FormNumberArray(PanelIndex)).Button_assign_default(ButtonNumberArray(PanelIndex), 0)
                 End If
             Else
-                Tempint = Skin_Form(FormNumberArray(file_misreadArray)).Button_assign_default(ButtonNumberArray(file_misreadArray), 0)
+                Tempint = Skin_Form(FormNumberArray(PanelIndex)).Button_assign_default(ButtonNumberArray(PanelIndex), 0)
             End If
             TempString = KeyAssign_IntegerToString(Tempint)
-            TempString = KeyAssign_FontSize(TempString, TempFontSizeInt)
-            keyconfig_panel(file_misreadArray).Button_keyconfig1.Font = New Font(keyconfig_panel(file_misreadArray).Button_keyconfig1.Font.Name, TempFontSizeInt)
+            TempString = KeyAssign_FontSize(TempString, TempFontSize)
+            keyconfig_panel(PanelIndex).Button_keyconfig1.Font = New Font(keyconfig_panel(PanelIndex).Button_keyconfig1.Font.Name, TempFontSize)
             ' KeyRawAssign keeps the raw integer; OK writes back this value, not the button text.
-            keyconfig_panel(file_misreadArray).KeyRawAssign(0) = Tempint
-            keyconfig_panel(file_misreadArray).Button_keyconfig1.Text = TempString
+            keyconfig_panel(PanelIndex).KeyRawAssign(0) = Tempint
+            keyconfig_panel(PanelIndex).Button_keyconfig1.Text = TempString
 
             If Send_StartOrDefault = 0 Then
-                If izime7 = 1 Then
+                If SaveSkinFound = 1 Then
                     'エラーを無視
                     Try
-                        Tempint = Form_config.TempSaveClassList(misreadArray).Form(FormNumberArray(file_misreadArray)).Button_assign_SaveBefore(ButtonNumberArray(file_misreadArray), 1)
+                        Tempint = Form_config.TempSaveClassList(SaveSkinIndex).Form(FormNumberArray(PanelIndex)).Button_assign_SaveBefore(ButtonNumberArray(PanelIndex), 1)
                     Catch ex As Exception
-                        Tempint = Skin_Form(FormNumberArray(file_misreadArray)).Button_assign_default(ButtonNumberArray(file_misreadArray), 1)
+                        Tempint = Skin_Form(FormNumberArray(PanelIndex)).Button_assign_default(ButtonNumberArray(PanelIndex), 1)
                     End Try
                 Else
-                    Tempint = Skin_Form(FormNumberArray(file_misreadArray)).Button_assign_default(ButtonNumberArray(file_misreadArray), 1)
+                    Tempint = Skin_Form(FormNumberArray(PanelIndex)).Button_assign_default(ButtonNumberArray(PanelIndex), 1)
                 End If
             Else
-                Tempint = Skin_Form(FormNumberArray(file_misreadArray)).Button_assign_default(ButtonNumberArray(file_misreadArray), 1)
+                Tempint = Skin_Form(FormNumberArray(PanelIndex)).Button_assign_default(ButtonNumberArray(PanelIndex), 1)
             End If
             TempString = KeyAssign_IntegerToString(Tempint)
-            TempString = KeyAssign_FontSize(TempString, TempFontSizeInt)
-            keyconfig_panel(file_misreadArray).Button_keyconfig2.Font = New Font(keyconfig_panel(file_misreadArray).Button_keyconfig2.Font.Name, TempFontSizeInt)
+            TempString = KeyAssign_FontSize(TempString, TempFontSize)
+            keyconfig_panel(PanelIndex).Button_keyconfig2.Font = New Font(keyconfig_panel(PanelIndex).Button_keyconfig2.Font.Name, TempFontSize)
 
-            keyconfig_panel(file_misreadArray).KeyRawAssign(1) = Tempint
-            keyconfig_panel(file_misreadArray).Button_keyconfig2.Text = KeyAssign_IntegerToString(Tempint)
+            keyconfig_panel(PanelIndex).KeyRawAssign(1) = Tempint
+            keyconfig_panel(PanelIndex).Button_keyconfig2.Text = KeyAssign_IntegerToString(Tempint)
 
             If Send_StartOrDefault = 0 Then
-                If izime7 = 1 Then
+                If SaveSkinFound = 1 Then
                     'エラーを無視
                     Try
-                        Tempint = Form_config.TempSaveClassList(misreadArray).Form(FormNumberArray(file_misreadArray)).Button_assign_SaveBefore(ButtonNumberArray(file_misreadArray), 2)
+                        Tempint = Form_config.TempSaveClassList(SaveSkinIndex).Form(FormNumberArray(PanelIndex)).Button_assign_SaveBefore(ButtonNumberArray(PanelIndex), 2)
                     Catch ex As Exception
-                        Tempint = Skin_Form(FormNumberArray(file_misreadArray)).Button_assign_default(ButtonNumberArray(file_misreadArray), 2)
+                        Tempint = Skin_Form(FormNumberArray(PanelIndex)).Button_assign_default(ButtonNumberArray(PanelIndex), 2)
                     End Try
                 Else
-                    Tempint = Skin_Form(FormNumberArray(file_misreadArray)).Button_assign_default(ButtonNumberArray(file_misreadArray), 2)
+                    Tempint = Skin_Form(FormNumberArray(PanelIndex)).Button_assign_default(ButtonNumberArray(PanelIndex), 2)
                 End If
             Else
-                Tempint = Skin_Form(FormNumberArray(file_misreadArray)).Button_assign_default(ButtonNumberArray(file_misreadArray), 2)
+                Tempint = Skin_Form(FormNumberArray(PanelIndex)).Button_assign_default(ButtonNumberArray(PanelIndex), 2)
             End If
             TempString = KeyAssign_IntegerToString(Tempint)
-            TempString = KeyAssign_FontSize(TempString, TempFontSizeInt)
-            keyconfig_panel(file_misreadArray).Button_keyconfig3.Font = New Font(keyconfig_panel(file_misreadArray).Button_keyconfig3.Font.Name, TempFontSizeInt)
+            TempString = KeyAssign_FontSize(TempString, TempFontSize)
+            keyconfig_panel(PanelIndex).Button_keyconfig3.Font = New Font(keyconfig_panel(PanelIndex).Button_keyconfig3.Font.Name, TempFontSize)
 
-            keyconfig_panel(file_misreadArray).KeyRawAssign(2) = Tempint
-            keyconfig_panel(file_misreadArray).Button_keyconfig3.Text = KeyAssign_IntegerToString(Tempint)
+            keyconfig_panel(PanelIndex).KeyRawAssign(2) = Tempint
+            keyconfig_panel(PanelIndex).Button_keyconfig3.Text = KeyAssign_IntegerToString(Tempint)
 
             If Send_StartOrDefault = 0 Then
-                If izime7 = 1 Then
+                If SaveSkinFound = 1 Then
                     'エラーを無視
                     Try
-                        Tempint = Form_config.TempSaveClassList(misreadArray).Form(FormNumberArray(file_misreadArray)).Button_assign_SaveBefore(ButtonNumberArray(file_misreadArray), 3)
+                        Tempint = Form_config.TempSaveClassList(SaveSkinIndex).Form(FormNumberArray(PanelIndex)).Button_assign_SaveBefore(ButtonNumberArray(PanelIndex), 3)
 
                     Catch ex As Exception
-                        Tempint = Skin_Form(FormNumberArray(file_misreadArray)).Button_assign_default(ButtonNumberArray(file_misreadArray), 3)
+                        Tempint = Skin_Form(FormNumberArray(PanelIndex)).Button_assign_default(ButtonNumberArray(PanelIndex), 3)
                     End Try
                 Else
-                    Tempint = Skin_Form(FormNumberArray(file_misreadArray)).Button_assign_default(ButtonNumberArray(file_misreadArray), 3)
+                    Tempint = Skin_Form(FormNumberArray(PanelIndex)).Button_assign_default(ButtonNumberArray(PanelIndex), 3)
                 End If
             Else
-                Tempint = Skin_Form(FormNumberArray(file_misreadArray)).Button_assign_default(ButtonNumberArray(file_misreadArray), 3)
+                Tempint = Skin_Form(FormNumberArray(PanelIndex)).Button_assign_default(ButtonNumberArray(PanelIndex), 3)
             End If
             TempString = KeyAssign_IntegerToString(Tempint)
-            TempString = KeyAssign_FontSize(TempString, TempFontSizeInt)
-            keyconfig_panel(file_misreadArray).Button_keyconfig4.Font = New Font(keyconfig_panel(file_misreadArray).Button_keyconfig4.Font.Name, TempFontSizeInt)
+            TempString = KeyAssign_FontSize(TempString, TempFontSize)
+            keyconfig_panel(PanelIndex).Button_keyconfig4.Font = New Font(keyconfig_panel(PanelIndex).Button_keyconfig4.Font.Name, TempFontSize)
 
-            keyconfig_panel(file_misreadArray).KeyRawAssign(3) = Tempint
-            keyconfig_panel(file_misreadArray).Button_keyconfig4.Text = KeyAssign_IntegerToString(Tempint)
+            keyconfig_panel(PanelIndex).KeyRawAssign(3) = Tempint
+            keyconfig_panel(PanelIndex).Button_keyconfig4.Text = KeyAssign_IntegerToString(Tempint)
 
             If Send_StartOrDefault = 0 Then
                 ' Rows are stacked from (10,10) with a 10 px gap below the previous row's Bottom,
                 ' so they must be placed in order.
-                Panel1.Controls.Add(keyconfig_panel(file_misreadArray))
+                Panel1.Controls.Add(keyconfig_panel(PanelIndex))
 
-                If file_misreadArray = 0 Then
-                    keyconfig_panel(file_misreadArray).Location = New System.Drawing.Point(10, 10)
+                If PanelIndex = 0 Then
+                    keyconfig_panel(PanelIndex).Location = New System.Drawing.Point(10, 10)
                 Else
-                    keyconfig_panel(file_misreadArray).Location = New System.Drawing.Point(10, keyconfig_panel(file_misreadArray - 1).Bottom + 10)
+                    keyconfig_panel(PanelIndex).Location = New System.Drawing.Point(10, keyconfig_panel(PanelIndex - 1).Bottom + 10)
                 End If
-                keyconfig_panel(file_misreadArray).Width = tempWidth
+                keyconfig_panel(PanelIndex).Width = tempWidth
             End If
 
-            keyconfig_panel(file_misreadArray).Label_keyname.Text = ButtonLabelArray(file_misreadArray)
+            keyconfig_panel(PanelIndex).Label_keyname.Text = ButtonLabelArray(PanelIndex)
 
-        Next file_misreadArray
+        Next PanelIndex
 
         ' Moving Panel_Dummy under the last row stretches the auto-scroll area to just past that
         ' row.
@@ -317,35 +317,35 @@ TempSaveClassList_EXIT:
     ''' WaitTime(20).
     ''' </summary>
     Private Sub Panel1_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Panel1.MouseDown
-        Dim rr As Integer
-        Dim rr_mouse As Integer
-        Dim rr_next As Integer
+        Dim StartScrollY As Integer
+        Dim StartMousePointY As Integer
+        Dim ScrollY As Integer
 
 
-        Dim mouse_side = MouseButtons
+        Dim PreMouseButtons = MouseButtons
 
-        rr_mouse = MousePosition.Y
+        StartMousePointY = MousePosition.Y
         ' Converts the negative AutoScrollPosition into the positive offset at the start of the
         ' drag.
-        rr = 0 - Panel1.AutoScrollPosition.Y
-Continue_SystemInformatin:
-        If mouse_side = MouseButtons Then
+        StartScrollY = 0 - Panel1.AutoScrollPosition.Y
+Continue_Drag:
+        If PreMouseButtons = MouseButtons Then
             Call WaitTime(20)
             ' New offset = start offset + distance the pointer moved up. From 100, moving up 30 px
             ' gives 130; moving down 150 px gives -50, clamped to 0.
-            rr_next = rr_mouse - MousePosition.Y + rr
-            If rr_next < 0 Then
-                rr_next = 0
+            ScrollY = StartMousePointY - MousePosition.Y + StartScrollY
+            If ScrollY < 0 Then
+                ScrollY = 0
             End If
-            Panel1.AutoScrollPosition = New Point(0, rr_next)
-            GoTo Continue_SystemInformatin
+            Panel1.AutoScrollPosition = New Point(0, ScrollY)
+            GoTo Continue_Drag
         End If
 
         ' One last update after the buttons change, so the final pointer position is applied.
-        rr_next = rr_mouse - MousePosition.Y + rr
-        If rr_next < 0 Then
-            rr_next = 0
+        ScrollY = StartMousePointY - MousePosition.Y + StartScrollY
+        If ScrollY < 0 Then
+            ScrollY = 0
         End If
-        Panel1.AutoScrollPosition = New Point(0, rr_next)
+        Panel1.AutoScrollPosition = New Point(0, ScrollY)
     End Sub
 End Class
