@@ -12,10 +12,8 @@ Public Class Form_keyselect
     End Sub
 
     Private Sub Form_keyselect_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Dim WindowSizeWidth As Integer = Screen.GetBounds(Me).Width
-        Dim WindowSizeHeight As Integer = Screen.GetBounds(Me).Height
         Dim SelectedItem As String
-        Dim selectedkey As String
+        Dim selectedkey As Integer
         ' The dialog is offset by a tenth of the config window's size, so a window 800 wide places
         ' it 80 px right of that window's left edge. StartPosition is Manual, so this Location is
         ' the one that takes effect.
@@ -26,7 +24,7 @@ Public Class Form_keyselect
         SelectedItem = KeyAssign_IntegerToString(selectedkey)
 
         Dim loopcount As Integer = 0
-        Dim romore As Integer = 0
+        Dim ItemFound As Integer = 0
         Dim counter As Integer
 
         '※アイテム数1から数える
@@ -34,39 +32,39 @@ Public Class Form_keyselect
         For counter = 0 To loopcount
             If SelectedItem = ListBox1.Items(counter) Then
                 ListBox1.SelectedIndex = counter
-                romore = 1
+                ItemFound = 1
                 Exit For
             End If
         Next
 
-        If romore = 0 Then
+        If ItemFound = 0 Then
             loopcount = ListBox2.Items.Count - 1
             For counter = 0 To loopcount
                 If SelectedItem = ListBox2.Items(counter) Then
                     ListBox2.SelectedIndex = counter
-                    romore = 1
+                    ItemFound = 1
                     Exit For
                 End If
             Next
         End If
 
-        If romore = 0 Then
+        If ItemFound = 0 Then
             loopcount = ListBox3.Items.Count - 1
             For counter = 0 To loopcount
                 If SelectedItem = ListBox3.Items(counter) Then
                     ListBox3.SelectedIndex = counter
-                    romore = 1
+                    ItemFound = 1
                     Exit For
                 End If
             Next
         End If
 
-        If romore = 0 Then
+        If ItemFound = 0 Then
             loopcount = ListBox4.Items.Count - 1
             For counter = 0 To loopcount
                 If SelectedItem = ListBox4.Items(counter) Then
                     ListBox4.SelectedIndex = counter
-                    romore = 1
+                    ItemFound = 1
                     Exit For
                 End If
             Next

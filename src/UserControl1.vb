@@ -99,22 +99,22 @@ Public Class UserControl1
 
         ' AutoScrollPosition.Y reads back negative, so this turns it into the positive offset the
         ' setter takes.
-        Dim distance As Integer = CInt(0 - Form_keyconfig.Panel1.AutoScrollPosition.Y)
+        Dim distance As Integer = 0 - Form_keyconfig.Panel1.AutoScrollPosition.Y
         '最初にマウスが離れるまで待つ
         While PreMouseButtons = MouseButtons
             Main_Module.WaitTime(20)
             ' Example: press at Y 500, mouse now at 460, offset 100 gives 140, so dragging up
             ' scrolls down.
-            StartPanel_keyconfigTopY = CInt(StartMousePointY - MousePosition.Y + distance)
+            StartPanel_keyconfigTopY = StartMousePointY - MousePosition.Y + distance
             ' The scroll offset may not go below zero.
             If StartPanel_keyconfigTopY < 0 Then StartPanel_keyconfigTopY = 0
             Form_keyconfig.Panel1.AutoScrollPosition = New Point(0, StartPanel_keyconfigTopY)
             ' If the button is already released before the first pass, ChangeValue stays 0 and the
             ' press counts as a click.
-            ChangeValue = CInt(StartPanel_keyconfigTopY - distance)
+            ChangeValue = StartPanel_keyconfigTopY - distance
         End While
         '更新を停止した直後の座標
-        StartPanel_keyconfigTopY = CInt(StartMousePointY - MousePosition.Y + distance)
+        StartPanel_keyconfigTopY = StartMousePointY - MousePosition.Y + distance
         If StartPanel_keyconfigTopY < 0 Then StartPanel_keyconfigTopY = 0
         Form_keyconfig.Panel1.AutoScrollPosition = New Point(0, StartPanel_keyconfigTopY)
 
