@@ -173,7 +173,7 @@ Public Class Form1
         Dim Temp_ID As Integer
         Dim Temp_ID_Count As Integer
         For i As Integer = 0 To ButtonDetectionPictureBox.Length - 1
-            Dim Transparent_Flag As Integer = 0
+            Dim Hit_Flag As Integer = 0
             Dim ButtonDetection_Temp_ColorValue As Color = Nothing
             Dim ButtonDetection_Temp_Rectangle_Value As Rectangle
             ButtonDetection_Temp_Rectangle_Value = ButtonDetectionPictureBox(i).Bounds
@@ -187,12 +187,12 @@ Public Class Form1
                 Catch ex As Exception
                 End Try
                 If ButtonDetection_Temp_ColorValue.ToArgb = Color.Black.ToArgb Then
-                    Transparent_Flag = 1
+                    Hit_Flag = 1
                 End If
             End If
             ' Visible doubles as the pressed state, so a button that is already shown is not
             ' pressed again.
-            If Transparent_Flag = 1 AndAlso ButtonPictureBox(i).Visible = False Then
+            If Hit_Flag = 1 AndAlso ButtonPictureBox(i).Visible = False Then
                 ReDim Preserve Temp_For_ButtonDown(Temp_ID)
                 ReDim Preserve BackUp_For_ButtonDown(Temp_ID)
                 Temp_For_ButtonDown(Temp_ID) = Me
@@ -232,7 +232,7 @@ Public Class Form1
         Dim Temp_ID As Integer
         Dim Temp_ID_Count As Integer = 0
         For i As Integer = 0 To ButtonDetectionPictureBox.Length - 1
-            Dim Transparent_Flag As Integer = 0
+            Dim Hit_Flag As Integer = 0
             Dim ButtonDetection_Temp_ColorValue As Color = Nothing
             Dim ButtonDetection_Temp_Rectangle_Value As Rectangle
             ButtonDetection_Temp_Rectangle_Value = ButtonDetectionPictureBox(i).Bounds
@@ -242,11 +242,11 @@ Public Class Form1
                 Catch ex As Exception
                 End Try
                 If ButtonDetection_Temp_ColorValue.ToArgb = Color.Black.ToArgb Then
-                    Transparent_Flag = 1
+                    Hit_Flag = 1
                 End If
             End If
             ' Only buttons currently shown as pressed are released by a lift.
-            If Transparent_Flag = 1 AndAlso ButtonPictureBox(i).Visible = True Then
+            If Hit_Flag = 1 AndAlso ButtonPictureBox(i).Visible = True Then
                 ReDim Preserve Temp_For_ButtonUp(Temp_ID)
                 ReDim Preserve BackUp_For_ButtonUp(Temp_ID)
                 Temp_For_ButtonUp(Temp_ID) = Me
@@ -308,7 +308,7 @@ Public Class Form1
         Dim Temp_For_ButtonUp() As Form1
         Dim BackUp_For_ButtonUp() As Integer
         Dim Temp_For_ButtonDown() As Form1
-        Dim BackUp_For_ButtonDown() As Integer
+        Dim BackUp_Handles() As Integer
         Dim BackUp_IDs() As Integer
         Dim Temp_ID_ButtonDown As Integer
         Dim Temp_ID_ButtonUp As Integer
@@ -325,10 +325,10 @@ Public Class Form1
             Next
             If Add_Flag = 1 Then
                 ReDim Preserve Temp_For_ButtonDown(Temp_ID_ButtonDown)
-                ReDim Preserve BackUp_For_ButtonDown(Temp_ID_ButtonDown)
+                ReDim Preserve BackUp_Handles(Temp_ID_ButtonDown)
                 ReDim Preserve BackUp_IDs(Temp_ID_ButtonDown)
                 Temp_For_ButtonDown(Temp_ID_ButtonDown) = Me
-                BackUp_For_ButtonDown(Temp_ID_ButtonDown) = Me.Handle
+                BackUp_Handles(Temp_ID_ButtonDown) = Me.Handle
                 BackUp_IDs(Temp_ID_ButtonDown) = ia
                 Temp_ID_ButtonDown += 1
                 If ButtonPictureBox(ia).Visible = False Then
@@ -353,7 +353,7 @@ Public Class Form1
             ' ButtonDown gets 1 when the hit set has the same handles and indices as the last set
             ' sent with 0, or when it has fewer entries than that set. Only in the other case does
             ' it get 0, and only then is that stored set replaced.
-            If Form1_TouchUpDate_TempSendForms1_BackUpHandle IsNot Nothing AndAlso Form1_TouchUpDate_TempSendIndexs1_BackUp IsNot Nothing AndAlso ArrayCompare_Int(Form1_TouchUpDate_TempSendForms1_BackUpHandle, BackUp_For_ButtonDown) = True AndAlso ArrayCompare_Int(Form1_TouchUpDate_TempSendIndexs1_BackUp, BackUp_IDs) = True Then
+            If Form1_TouchUpDate_TempSendForms1_BackUpHandle IsNot Nothing AndAlso Form1_TouchUpDate_TempSendIndexs1_BackUp IsNot Nothing AndAlso ArrayCompare_Int(Form1_TouchUpDate_TempSendForms1_BackUpHandle, BackUp_Handles) = True AndAlso ArrayCompare_Int(Form1_TouchUpDate_TempSendIndexs1_BackUp, BackUp_IDs) = True Then
                 Call ButtonDown(Temp_For_ButtonDown, BackUp_IDs, 1)
             Else
                 If Form1_TouchUpDate_TempSendIndexs1_BackUp IsNot Nothing AndAlso Form1_TouchUpDate_TempSendIndexs1_BackUp.Length > BackUp_IDs.Length Then
